@@ -1,6 +1,6 @@
-namespace App.Strings {
+namespace Localization {
     [System.Runtime.InteropServices.StructLayout(System.Runtime.InteropServices.LayoutKind.Auto, CharSet = System.Runtime.InteropServices.CharSet.Auto)]
-    internal class StringTable {
+    public class StringTable {
         internal static byte[] EncodedBytes;
         internal static string[] StringCache;
         
@@ -10,1071 +10,1071 @@ namespace App.Strings {
             return value;
         }
         
-        public static string GetString0() {
+        public static string CachedText0() {
             return StringCache[0] ?? Decode(0, 0, 26);
         }
         
-        public static string GetString1() {
+        public static string CachedText1() {
             return StringCache[1] ?? Decode(1, 26, 28);
         }
         
-        public static string GetString2() {
+        public static string CachedText2() {
             return StringCache[2] ?? Decode(2, 54, 0);
         }
         
-        public static string GetString3() {
+        public static string CachedText3() {
             return StringCache[3] ?? Decode(3, 54, 19);
         }
         
-        public static string GetString4() {
+        public static string CachedText4() {
             return StringCache[4] ?? Decode(4, 73, 39);
         }
         
-        public static string GetString5() {
+        public static string CachedText5() {
             return StringCache[5] ?? Decode(5, 112, 1);
         }
         
-        public static string GetString6() {
+        public static string CachedText6() {
             return StringCache[6] ?? Decode(6, 113, 7);
         }
         
-        public static string GetString7() {
+        public static string CachedText7() {
             return StringCache[7] ?? Decode(7, 120, 3);
         }
         
-        public static string GetString8() {
+        public static string CachedText8() {
             return StringCache[8] ?? Decode(8, 123, 127);
         }
         
-        public static string GetString9() {
+        public static string CachedText9() {
             return StringCache[9] ?? Decode(9, 250, 7);
         }
         
-        public static string GetString10() {
+        public static string CachedText10() {
             return StringCache[10] ?? Decode(10, 257, 31);
         }
         
-        public static string GetString11() {
+        public static string CachedText11() {
             return StringCache[11] ?? Decode(11, 288, 2);
         }
         
-        public static string GetString12() {
+        public static string CachedText12() {
             return StringCache[12] ?? Decode(12, 290, 20);
         }
         
-        public static string GetString13() {
+        public static string CachedText13() {
             return StringCache[13] ?? Decode(13, 310, 19);
         }
         
-        public static string GetString14() {
+        public static string CachedText14() {
             return StringCache[14] ?? Decode(14, 329, 9);
         }
         
-        public static string GetString15() {
+        public static string CachedText15() {
             return StringCache[15] ?? Decode(15, 338, 75);
         }
         
-        public static string GetString16() {
+        public static string CachedText16() {
             return StringCache[16] ?? Decode(16, 413, 11);
         }
         
-        public static string GetString17() {
+        public static string CachedText17() {
             return StringCache[17] ?? Decode(17, 424, 16);
         }
         
-        public static string GetString18() {
+        public static string CachedText18() {
             return StringCache[18] ?? Decode(18, 440, 9);
         }
         
-        public static string GetString19() {
+        public static string CachedText19() {
             return StringCache[19] ?? Decode(19, 449, 79);
         }
         
-        public static string GetString20() {
+        public static string CachedText20() {
             return StringCache[20] ?? Decode(20, 528, 20);
         }
         
-        public static string GetString21() {
+        public static string CachedText21() {
             return StringCache[21] ?? Decode(21, 548, 6);
         }
         
-        public static string GetString22() {
+        public static string CachedText22() {
             return StringCache[22] ?? Decode(22, 554, 11);
         }
         
-        public static string GetString23() {
+        public static string CachedText23() {
             return StringCache[23] ?? Decode(23, 565, 5);
         }
         
-        public static string GetString24() {
+        public static string CachedText24() {
             return StringCache[24] ?? Decode(24, 570, 5);
         }
         
-        public static string GetString25() {
+        public static string CachedText25() {
             return StringCache[25] ?? Decode(25, 575, 2);
         }
         
-        public static string GetString26() {
+        public static string CachedText26() {
             return StringCache[26] ?? Decode(26, 577, 8);
         }
         
-        public static string GetString27() {
+        public static string CachedText27() {
             return StringCache[27] ?? Decode(27, 585, 6);
         }
         
-        public static string GetString28() {
+        public static string CachedText28() {
             return StringCache[28] ?? Decode(28, 591, 12);
         }
         
-        public static string GetString29() {
+        public static string CachedText29() {
             return StringCache[29] ?? Decode(29, 603, 77);
         }
         
-        public static string GetString30() {
+        public static string CachedText30() {
             return StringCache[30] ?? Decode(30, 680, 9);
         }
         
-        public static string GetString31() {
+        public static string CachedText31() {
             return StringCache[31] ?? Decode(31, 689, 25);
         }
         
-        public static string GetString32() {
+        public static string CachedText32() {
             return StringCache[32] ?? Decode(32, 714, 12);
         }
         
-        public static string GetString33() {
+        public static string CachedText33() {
             return StringCache[33] ?? Decode(33, 726, 164);
         }
         
-        public static string GetString34() {
+        public static string CachedText34() {
             return StringCache[34] ?? Decode(34, 890, 9);
         }
         
-        public static string GetString35() {
+        public static string CachedText35() {
             return StringCache[35] ?? Decode(35, 899, 26);
         }
         
-        public static string GetString36() {
+        public static string CachedText36() {
             return StringCache[36] ?? Decode(36, 925, 6);
         }
         
-        public static string GetString37() {
+        public static string CachedText37() {
             return StringCache[37] ?? Decode(37, 931, 11);
         }
         
-        public static string GetString38() {
+        public static string CachedText38() {
             return StringCache[38] ?? Decode(38, 942, 16);
         }
         
-        public static string GetString39() {
+        public static string CachedText39() {
             return StringCache[39] ?? Decode(39, 958, 139);
         }
         
-        public static string GetString40() {
+        public static string CachedText40() {
             return StringCache[40] ?? Decode(40, 1097, 10);
         }
         
-        public static string GetString41() {
+        public static string CachedText41() {
             return StringCache[41] ?? Decode(41, 1107, 23);
         }
         
-        public static string GetString42() {
+        public static string CachedText42() {
             return StringCache[42] ?? Decode(42, 1130, 10);
         }
         
-        public static string GetString43() {
+        public static string CachedText43() {
             return StringCache[43] ?? Decode(43, 1140, 31);
         }
         
-        public static string GetString44() {
+        public static string CachedText44() {
             return StringCache[44] ?? Decode(44, 1171, 9);
         }
         
-        public static string GetString45() {
+        public static string CachedText45() {
             return StringCache[45] ?? Decode(45, 1180, 16);
         }
         
-        public static string GetString46() {
+        public static string CachedText46() {
             return StringCache[46] ?? Decode(46, 1196, 9);
         }
         
-        public static string GetString47() {
+        public static string CachedText47() {
             return StringCache[47] ?? Decode(47, 1205, 18);
         }
         
-        public static string GetString48() {
+        public static string CachedText48() {
             return StringCache[48] ?? Decode(48, 1223, 3);
         }
         
-        public static string GetString49() {
+        public static string CachedText49() {
             return StringCache[49] ?? Decode(49, 1226, 4);
         }
         
-        public static string GetString50() {
+        public static string CachedText50() {
             return StringCache[50] ?? Decode(50, 1230, 5);
         }
         
-        public static string GetString51() {
+        public static string CachedText51() {
             return StringCache[51] ?? Decode(51, 1235, 6);
         }
 
-        public static string GetString52() {
+        public static string CachedText52() {
             return StringCache[52] ?? Decode(52, 1241, 7);
         }
 
-        public static string GetString53() {
+        public static string CachedText53() {
             return StringCache[53] ?? Decode(53, 1248, 11);
         }
 
-        public static string GetString54() {
+        public static string CachedText54() {
             return StringCache[54] ?? Decode(54, 1259, 15);
         }
 
-        public static string GetString55() {
+        public static string CachedText55() {
             return StringCache[55] ?? Decode(55, 1274, 12);
         }
 
-        public static string GetString56() {
+        public static string CachedText56() {
             return StringCache[56] ?? Decode(56, 1286, 6);
         }
 
-        public static string GetString57() {
+        public static string CachedText57() {
             return StringCache[57] ?? Decode(57, 1292, 51);
         }
 
-        public static string GetString58() {
+        public static string CachedText58() {
             return StringCache[58] ?? Decode(58, 1343, 6);
         }
 
-        public static string GetString59() {
+        public static string CachedText59() {
             return StringCache[59] ?? Decode(59, 1349, 16);
         }
 
-        public static string GetString60() {
+        public static string CachedText60() {
             return StringCache[60] ?? Decode(60, 1365, 21);
         }
 
-        public static string GetString61() {
+        public static string CachedText61() {
             return StringCache[61] ?? Decode(61, 1386, 25);
         }
 
-        public static string GetString62() {
+        public static string CachedText62() {
             return StringCache[62] ?? Decode(62, 1411, 9);
         }
 
-        public static string GetString63() {
+        public static string CachedText63() {
             return StringCache[63] ?? Decode(63, 1420, 13);
         }
 
-        public static string GetString64() {
+        public static string CachedText64() {
             return StringCache[64] ?? Decode(64, 1433, 22);
         }
 
-        public static string GetString65() {
+        public static string CachedText65() {
             return StringCache[65] ?? Decode(65, 1455, 15);
         }
 
-        public static string GetString66() {
+        public static string CachedText66() {
             return StringCache[66] ?? Decode(66, 1470, 16);
         }
 
-        public static string GetString67() {
+        public static string CachedText67() {
             return StringCache[67] ?? Decode(67, 1486, 13);
         }
 
-        public static string GetString68() {
+        public static string CachedText68() {
             return StringCache[68] ?? Decode(68, 1499, 15);
         }
 
-        public static string GetString69() {
+        public static string CachedText69() {
             return StringCache[69] ?? Decode(69, 1514, 15);
         }
 
-        public static string GetString70() {
+        public static string CachedText70() {
             return StringCache[70] ?? Decode(70, 1529, 28);
         }
 
-        public static string GetString71() {
+        public static string CachedText71() {
             return StringCache[71] ?? Decode(71, 1557, 18);
         }
 
-        public static string GetString72() {
+        public static string CachedText72() {
             return StringCache[72] ?? Decode(72, 1575, 50);
         }
 
-        public static string GetString73() {
+        public static string CachedText73() {
             return StringCache[73] ?? Decode(73, 1625, 14);
         }
 
-        public static string GetString74() {
+        public static string CachedText74() {
             return StringCache[74] ?? Decode(74, 1639, 7);
         }
 
-        public static string GetString75() {
+        public static string CachedText266() {
             return StringCache[75] ?? Decode(75, 1646, 3);
         }
 
-        public static string GetString76() {
+        public static string CachedText243() {
             return StringCache[76] ?? Decode(76, 1649, 3);
         }
 
-        public static string GetString77() {
+        public static string CachedText244() {
             return StringCache[77] ?? Decode(77, 1652, 6);
         }
 
-        public static string GetString78() {
+        public static string CachedText245() {
             return StringCache[78] ?? Decode(78, 1658, 11);
         }
 
-        public static string GetString79() {
+        public static string CachedText246() {
             return StringCache[79] ?? Decode(79, 1669, 3);
         }
 
-        public static string GetString80() {
+        public static string CachedText247() {
             return StringCache[80] ?? Decode(80, 1672, 28);
         }
 
-        public static string GetString81() {
+        public static string CachedText248() {
             return StringCache[81] ?? Decode(81, 1700, 15);
         }
 
-        public static string GetString82() {
+        public static string CachedText249() {
             return StringCache[82] ?? Decode(82, 1715, 18);
         }
 
-        public static string GetString83() {
+        public static string CachedText250() {
             return StringCache[83] ?? Decode(83, 1733, 37);
         }
 
-        public static string GetString84() {
+        public static string CachedText251() {
             return StringCache[84] ?? Decode(84, 1770, 21);
         }
 
-        public static string GetString85() {
+        public static string CachedText252() {
             return StringCache[85] ?? Decode(85, 1791, 7);
         }
 
-        public static string GetString86() {
+        public static string CachedText253() {
             return StringCache[86] ?? Decode(86, 1798, 19);
         }
 
-        public static string GetString87() {
+        public static string CachedText254() {
             return StringCache[87] ?? Decode(87, 1817, 16);
         }
 
-        public static string GetString88() {
+        public static string CachedText255() {
             return StringCache[88] ?? Decode(88, 1833, 46);
         }
 
-        public static string GetString89() {
+        public static string CachedText256() {
             return StringCache[89] ?? Decode(89, 1879, 21);
         }
 
-        public static string GetString90() {
+        public static string CachedText257() {
             return StringCache[90] ?? Decode(90, 1900, 37);
         }
 
-        public static string GetString91() {
+        public static string CachedText258() {
             return StringCache[91] ?? Decode(91, 1937, 24);
         }
 
-        public static string GetString92() {
+        public static string CachedText259() {
             return StringCache[92] ?? Decode(92, 1961, 39);
         }
 
-        public static string GetString93() {
+        public static string CachedText260() {
             return StringCache[93] ?? Decode(93, 2000, 20);
         }
 
-        public static string GetString94() {
+        public static string CachedText261() {
             return StringCache[94] ?? Decode(94, 2020, 9);
         }
 
-        public static string GetString95() {
+        public static string CachedText262() {
             return StringCache[95] ?? Decode(95, 2029, 63);
         }
 
-        public static string GetString96() {
+        public static string CachedText263() {
             return StringCache[96] ?? Decode(96, 2092, 6);
         }
 
-        public static string GetString97() {
+        public static string CachedText264() {
             return StringCache[97] ?? Decode(97, 2098, 11);
         }
 
-        public static string GetString98() {
+        public static string CachedText265() {
             return StringCache[98] ?? Decode(98, 2109, 59);
         }
 
-        public static string GetString99() {
+        public static string CachedText78() {
             return StringCache[99] ?? Decode(99, 2168, 13);
         }
 
-        public static string GetString100() {
+        public static string CachedText79() {
             return StringCache[100] ?? Decode(100, 2181, 20);
         }
 
-        public static string GetString101() {
+        public static string CachedText80() {
             return StringCache[101] ?? Decode(101, 2201, 7);
         }
 
-        public static string GetString102() {
+        public static string CachedText81() {
             return StringCache[102] ?? Decode(102, 2208, 30);
         }
 
-        public static string GetString103() {
+        public static string CachedText82() {
             return StringCache[103] ?? Decode(103, 2238, 49);
         }
 
-        public static string GetString104() {
+        public static string CachedText83() {
             return StringCache[104] ?? Decode(104, 2287, 1);
         }
 
-        public static string GetString105() {
+        public static string CachedText76() {
             return StringCache[105] ?? Decode(105, 2288, 12);
         }
 
-        public static string GetString106() {
+        public static string CachedText84() {
             return StringCache[106] ?? Decode(106, 2300, 88);
         }
 
-        public static string GetString107() {
+        public static string CachedText85() {
             return StringCache[107] ?? Decode(107, 2388, 41);
         }
 
-        public static string GetString108() {
+        public static string CachedText86() {
             return StringCache[108] ?? Decode(108, 2429, 33);
         }
 
-        public static string GetString109() {
+        public static string CachedText87() {
             return StringCache[109] ?? Decode(109, 2462, 32);
         }
 
-        public static string GetString110() {
+        public static string CachedText88() {
             return StringCache[110] ?? Decode(110, 2494, 26);
         }
 
-        public static string GetString111() {
+        public static string CachedText89() {
             return StringCache[111] ?? Decode(111, 2520, 87);
         }
 
-        public static string GetString112() {
+        public static string CachedText90() {
             return StringCache[112] ?? Decode(112, 2607, 22);
         }
 
-        public static string GetString113() {
+        public static string CachedText91() {
             return StringCache[113] ?? Decode(113, 2629, 17);
         }
 
-        public static string GetString114() {
+        public static string CachedText92() {
             return StringCache[114] ?? Decode(114, 2646, 4);
         }
 
-        public static string GetString115() {
+        public static string CachedText93() {
             return StringCache[115] ?? Decode(115, 2650, 1);
         }
 
-        public static string GetString116() {
+        public static string CachedText94() {
             return StringCache[116] ?? Decode(116, 2651, 31);
         }
 
-        public static string GetString117() {
+        public static string CachedText95() {
             return StringCache[117] ?? Decode(117, 2682, 46);
         }
 
-        public static string GetString118() {
+        public static string CachedText96() {
             return StringCache[118] ?? Decode(118, 2728, 19);
         }
 
-        public static string GetString119() {
+        public static string CachedText97() {
             return StringCache[119] ?? Decode(119, 2747, 5);
         }
 
-        public static string GetString120() {
+        public static string CachedText98() {
             return StringCache[120] ?? Decode(120, 2752, 21);
         }
 
-        public static string GetString121() {
+        public static string CachedText99() {
             return StringCache[121] ?? Decode(121, 2773, 16);
         }
 
-        public static string GetString122() {
+        public static string CachedText100() {
             return StringCache[122] ?? Decode(122, 2789, 7);
         }
 
-        public static string GetString123() {
+        public static string CachedText101() {
             return StringCache[123] ?? Decode(123, 2796, 1);
         }
 
-        public static string GetString124() {
+        public static string CachedText102() {
             return StringCache[124] ?? Decode(124, 2797, 4);
         }
 
-        public static string GetString125() {
+        public static string CachedText103() {
             return StringCache[125] ?? Decode(125, 2801, 9);
         }
 
-        public static string GetString126() {
+        public static string CachedText104() {
             return StringCache[126] ?? Decode(126, 2810, 1);
         }
 
-        public static string GetString127() {
+        public static string CachedText105() {
             return StringCache[127] ?? Decode(127, 2811, 12);
         }
 
-        public static string GetString128() {
+        public static string CachedText106() {
             return StringCache[128] ?? Decode(128, 2823, 10);
         }
 
-        public static string GetString129() {
+        public static string CachedText107() {
             return StringCache[129] ?? Decode(129, 2833, 1);
         }
 
-        public static string GetString130() {
+        public static string CachedText108() {
             return StringCache[130] ?? Decode(130, 2834, 21);
         }
 
-        public static string GetString131() {
+        public static string CachedText109() {
             return StringCache[131] ?? Decode(131, 2855, 26);
         }
 
-        public static string GetString132() {
+        public static string CachedText110() {
             return StringCache[132] ?? Decode(132, 2881, 17);
         }
 
-        public static string GetString133() {
+        public static string CachedText111() {
             return StringCache[133] ?? Decode(133, 2898, 16);
         }
 
-        public static string GetString134() {
+        public static string CachedText112() {
             return StringCache[134] ?? Decode(134, 2914, 25);
         }
 
-        public static string GetString135() {
+        public static string CachedText113() {
             return StringCache[135] ?? Decode(135, 2939, 6);
         }
 
-        public static string GetString136() {
+        public static string CachedText114() {
             return StringCache[136] ?? Decode(136, 2945, 7);
         }
 
-        public static string GetString137() {
+        public static string CachedText115() {
             return StringCache[137] ?? Decode(137, 2952, 10);
         }
 
-        public static string GetString138() {
+        public static string CachedText116() {
             return StringCache[138] ?? Decode(138, 2962, 150);
         }
 
-        public static string GetString139() {
+        public static string CachedText117() {
             return StringCache[139] ?? Decode(139, 3112, 76);
         }
 
-        public static string GetString140() {
+        public static string CachedText118() {
             return StringCache[140] ?? Decode(140, 3188, 98);
         }
 
-        public static string GetString141() {
+        public static string CachedText77() {
             return StringCache[141] ?? Decode(141, 3286, 8);
         }
 
-        public static string GetString142() {
+        public static string CachedText119() {
             return StringCache[142] ?? Decode(142, 3294, 77);
         }
 
-        public static string GetString143() {
+        public static string CachedText120() {
             return StringCache[143] ?? Decode(143, 3371, 11);
         }
 
-        public static string GetString144() {
+        public static string CachedText121() {
             return StringCache[144] ?? Decode(144, 3382, 8);
         }
 
-        public static string GetString145() {
+        public static string CachedText122() {
             return StringCache[145] ?? Decode(145, 3390, 21);
         }
 
-        public static string GetString146() {
+        public static string CachedText123() {
             return StringCache[146] ?? Decode(146, 3411, 1);
         }
 
-        public static string GetString147() {
+        public static string CachedText124() {
             return StringCache[147] ?? Decode(147, 3412, 1);
         }
 
-        public static string GetString148() {
+        public static string CachedText125() {
             return StringCache[148] ?? Decode(148, 3413, 13);
         }
 
-        public static string GetString149() {
+        public static string CachedText126() {
             return StringCache[149] ?? Decode(149, 3426, 12);
         }
 
-        public static string GetString150() {
+        public static string CachedText127() {
             return StringCache[150] ?? Decode(150, 3438, 50);
         }
 
-        public static string GetString151() {
+        public static string CachedText128() {
             return StringCache[151] ?? Decode(151, 3488, 10);
         }
 
-        public static string GetString152() {
+        public static string CachedText129() {
             return StringCache[152] ?? Decode(152, 3498, 168);
         }
 
-        public static string GetString153() {
+        public static string CachedText130() {
             return StringCache[153] ?? Decode(153, 3666, 7);
         }
 
-        public static string GetString154() {
+        public static string CachedText131() {
             return StringCache[154] ?? Decode(154, 3673, 71);
         }
 
-        public static string GetString155() {
+        public static string CachedText132() {
             return StringCache[155] ?? Decode(155, 3744, 12);
         }
 
-        public static string GetString156() {
+        public static string CachedText133() {
             return StringCache[156] ?? Decode(156, 3756, 1);
         }
 
-        public static string GetString157() {
+        public static string CachedText134() {
             return StringCache[157] ?? Decode(157, 3757, 28);
         }
 
-        public static string GetString158() {
+        public static string CachedText135() {
             return StringCache[158] ?? Decode(158, 3785, 6);
         }
 
-        public static string GetString159() {
+        public static string CachedText136() {
             return StringCache[159] ?? Decode(159, 3791, 6);
         }
 
-        public static string GetString160() {
+        public static string CachedText137() {
             return StringCache[160] ?? Decode(160, 3797, 4);
         }
 
-        public static string GetString161() {
+        public static string CachedText138() {
             return StringCache[161] ?? Decode(161, 3801, 9);
         }
 
-        public static string GetString162() {
+        public static string CachedText139() {
             return StringCache[162] ?? Decode(162, 3810, 28);
         }
 
-        public static string GetString163() {
+        public static string CachedText140() {
             return StringCache[163] ?? Decode(163, 3838, 8);
         }
 
-        public static string GetString164() {
+        public static string CachedText141() {
             return StringCache[164] ?? Decode(164, 3846, 12);
         }
 
-        public static string GetString165() {
+        public static string CachedText142() {
             return StringCache[165] ?? Decode(165, 3858, 27);
         }
 
-        public static string GetString166() {
+        public static string CachedText143() {
             return StringCache[166] ?? Decode(166, 3885, 9);
         }
 
-        public static string GetString167() {
+        public static string CachedText144() {
             return StringCache[167] ?? Decode(167, 3894, 13);
         }
 
-        public static string GetString168() {
+        public static string CachedText145() {
             return StringCache[168] ?? Decode(168, 3907, 31);
         }
 
-        public static string GetString169() {
+        public static string CachedText146() {
             return StringCache[169] ?? Decode(169, 3938, 23);
         }
 
-        public static string GetString170() {
+        public static string CachedText147() {
             return StringCache[170] ?? Decode(170, 3961, 22);
         }
 
-        public static string GetString171() {
+        public static string CachedText148() {
             return StringCache[171] ?? Decode(171, 3983, 23);
         }
 
-        public static string GetString172() {
+        public static string CachedText149() {
             return StringCache[172] ?? Decode(172, 4006, 19);
         }
 
-        public static string GetString173() {
+        public static string CachedText150() {
             return StringCache[173] ?? Decode(173, 4025, 31);
         }
 
-        public static string GetString174() {
+        public static string CachedText151() {
             return StringCache[174] ?? Decode(174, 4056, 6);
         }
 
-        public static string GetString175() {
+        public static string CachedText152() {
             return StringCache[175] ?? Decode(175, 4062, 26);
         }
 
-        public static string GetString176() {
+        public static string CachedText153() {
             return StringCache[176] ?? Decode(176, 4088, 30);
         }
 
-        public static string GetString177() {
+        public static string CachedText154() {
             return StringCache[177] ?? Decode(177, 4118, 6);
         }
 
-        public static string GetString178() {
+        public static string CachedText155() {
             return StringCache[178] ?? Decode(178, 4124, 26);
         }
 
-        public static string GetString179() {
+        public static string CachedText156() {
             return StringCache[179] ?? Decode(179, 4150, 36);
         }
 
-        public static string GetString180() {
+        public static string CachedText157() {
             return StringCache[180] ?? Decode(180, 4186, 4);
         }
 
-        public static string GetString181() {
+        public static string CachedText158() {
             return StringCache[181] ?? Decode(181, 4190, 21);
         }
 
-        public static string GetString182() {
+        public static string CachedText159() {
             return StringCache[182] ?? Decode(182, 4211, 19);
         }
 
-        public static string GetString183() {
+        public static string CachedText160() {
             return StringCache[183] ?? Decode(183, 4230, 25);
         }
 
-        public static string GetString184() {
+        public static string CachedText161() {
             return StringCache[184] ?? Decode(184, 4255, 5);
         }
 
-        public static string GetString185() {
+        public static string CachedText162() {
             return StringCache[185] ?? Decode(185, 4260, 9);
         }
 
-        public static string GetString186() {
+        public static string CachedText163() {
             return StringCache[186] ?? Decode(186, 4269, 14);
         }
 
-        public static string GetString187() {
+        public static string CachedText164() {
             return StringCache[187] ?? Decode(187, 4283, 3);
         }
 
-        public static string GetString188() {
+        public static string CachedText165() {
             return StringCache[188] ?? Decode(188, 4286, 7);
         }
 
-        public static string GetString189() {
+        public static string CachedText166() {
             return StringCache[189] ?? Decode(189, 4293, 5);
         }
 
-        public static string GetString190() {
+        public static string CachedText167() {
             return StringCache[190] ?? Decode(190, 4298, 8);
         }
 
-        public static string GetString191() {
+        public static string CachedText168() {
             return StringCache[191] ?? Decode(191, 4306, 22);
         }
 
-        public static string GetString192() {
+        public static string CachedText169() {
             return StringCache[192] ?? Decode(192, 4328, 29);
         }
 
-        public static string GetString193() {
+        public static string CachedText170() {
             return StringCache[193] ?? Decode(193, 4357, 9);
         }
 
-        public static string GetString194() {
+        public static string CachedText171() {
             return StringCache[194] ?? Decode(194, 4366, 23);
         }
 
-        public static string GetString195() {
+        public static string CachedText172() {
             return StringCache[195] ?? Decode(195, 4389, 57);
         }
 
-        public static string GetString196() {
+        public static string CachedText173() {
             return StringCache[196] ?? Decode(196, 4446, 16);
         }
 
-        public static string GetString197() {
+        public static string CachedText174() {
             return StringCache[197] ?? Decode(197, 4462, 16);
         }
 
-        public static string GetString198() {
+        public static string CachedText175() {
             return StringCache[198] ?? Decode(198, 4478, 36);
         }
 
-        public static string GetString199() {
+        public static string CachedText176() {
             return StringCache[199] ?? Decode(199, 4514, 6);
         }
 
-        public static string GetString200() {
+        public static string CachedText177() {
             return StringCache[200] ?? Decode(200, 4520, 5);
         }
 
-        public static string GetString201() {
+        public static string CachedText178() {
             return StringCache[201] ?? Decode(201, 4525, 7);
         }
 
-        public static string GetString202() {
+        public static string CachedText179() {
             return StringCache[202] ?? Decode(202, 4532, 5);
         }
 
-        public static string GetString203() {
+        public static string CachedText180() {
             return StringCache[203] ?? Decode(203, 4537, 9);
         }
 
-        public static string GetString204() {
+        public static string CachedText181() {
             return StringCache[204] ?? Decode(204, 4546, 7);
         }
 
-        public static string GetString205() {
+        public static string CachedText182() {
             return StringCache[205] ?? Decode(205, 4553, 38);
         }
 
-        public static string GetString206() {
+        public static string CachedText183() {
             return StringCache[206] ?? Decode(206, 4591, 9);
         }
 
-        public static string GetString207() {
+        public static string CachedText184() {
             return StringCache[207] ?? Decode(207, 4600, 7);
         }
 
-        public static string GetString208() {
+        public static string CachedText185() {
             return StringCache[208] ?? Decode(208, 4607, 38);
         }
 
-        public static string GetString209() {
+        public static string CachedText186() {
             return StringCache[209] ?? Decode(209, 4645, 17);
         }
 
-        public static string GetString210() {
+        public static string CachedText187() {
             return StringCache[210] ?? Decode(210, 4662, 22);
         }
 
-        public static string GetString211() {
+        public static string CachedText188() {
             return StringCache[211] ?? Decode(211, 4684, 69);
         }
 
-        public static string GetString212() {
+        public static string CachedText189() {
             return StringCache[212] ?? Decode(212, 4753, 8);
         }
 
-        public static string GetString213() {
+        public static string CachedText190() {
             return StringCache[213] ?? Decode(213, 4761, 23);
         }
 
-        public static string GetString214() {
+        public static string CachedText191() {
             return StringCache[214] ?? Decode(214, 4784, 13);
         }
 
-        public static string GetString215() {
+        public static string CachedText192() {
             return StringCache[215] ?? Decode(215, 4797, 30);
         }
 
-        public static string GetString216() {
+        public static string CachedText193() {
             return StringCache[216] ?? Decode(216, 4827, 15);
         }
 
-        public static string GetString217() {
+        public static string CachedText194() {
             return StringCache[217] ?? Decode(217, 4842, 34);
         }
 
-        public static string GetString218() {
+        public static string CachedText195() {
             return StringCache[218] ?? Decode(218, 4876, 20);
         }
 
-        public static string GetString219() {
+        public static string CachedText196() {
             return StringCache[219] ?? Decode(219, 4896, 32);
         }
 
-        public static string GetString220() {
+        public static string CachedText197() {
             return StringCache[220] ?? Decode(220, 4928, 50);
         }
 
-        public static string GetString221() {
+        public static string CachedText198() {
             return StringCache[221] ?? Decode(221, 4978, 11);
         }
 
-        public static string GetString222() {
+        public static string CachedText199() {
             return StringCache[222] ?? Decode(222, 4989, 8);
         }
 
-        public static string GetString223() {
+        public static string CachedText200() {
             return StringCache[223] ?? Decode(223, 4997, 17);
         }
 
-        public static string GetString224() {
+        public static string CachedText201() {
             return StringCache[224] ?? Decode(224, 5014, 6);
         }
 
-        public static string GetString225() {
+        public static string CachedText202() {
             return StringCache[225] ?? Decode(225, 5020, 19);
         }
 
-        public static string GetString226() {
+        public static string CachedText203() {
             return StringCache[226] ?? Decode(226, 5039, 8);
         }
 
-        public static string GetString227() {
+        public static string CachedText204() {
             return StringCache[227] ?? Decode(227, 5047, 8);
         }
 
-        public static string GetString228() {
+        public static string CachedText205() {
             return StringCache[228] ?? Decode(228, 5055, 8);
         }
 
-        public static string GetString229() {
+        public static string CachedText206() {
             return StringCache[229] ?? Decode(229, 5063, 5);
         }
 
-        public static string GetString230() {
+        public static string CachedText207() {
             return StringCache[230] ?? Decode(230, 5068, 19);
         }
 
-        public static string GetString231() {
+        public static string CachedText208() {
             return StringCache[231] ?? Decode(231, 5087, 8);
         }
 
-        public static string GetString232() {
+        public static string CachedText209() {
             return StringCache[232] ?? Decode(232, 5095, 8);
         }
 
-        public static string GetString233() {
+        public static string CachedText210() {
             return StringCache[233] ?? Decode(233, 5103, 18);
         }
 
-        public static string GetString234() {
+        public static string CachedText211() {
             return StringCache[234] ?? Decode(234, 5121, 8);
         }
 
-        public static string GetString235() {
+        public static string CachedText212() {
             return StringCache[235] ?? Decode(235, 5129, 14);
         }
 
-        public static string GetString236() {
+        public static string CachedText213() {
             return StringCache[236] ?? Decode(236, 5143, 7);
         }
 
-        public static string GetString237() {
+        public static string CachedText214() {
             return StringCache[237] ?? Decode(237, 5150, 7);
         }
 
-        public static string GetString238() {
+        public static string CachedText215() {
             return StringCache[238] ?? Decode(238, 5157, 8);
         }
 
-        public static string GetString239() {
+        public static string CachedText216() {
             return StringCache[239] ?? Decode(239, 5165, 15);
         }
 
-        public static string GetString240() {
+        public static string CachedText217() {
             return StringCache[240] ?? Decode(240, 5180, 16);
         }
 
-        public static string GetString241() {
+        public static string CachedText218() {
             return StringCache[241] ?? Decode(241, 5196, 13);
         }
 
-        public static string GetString242() {
+        public static string CachedText219() {
             return StringCache[242] ?? Decode(242, 5209, 9);
         }
 
-        public static string GetString243() {
+        public static string CachedText220() {
             return StringCache[243] ?? Decode(243, 5218, 20);
         }
 
-        public static string GetString244() {
+        public static string CachedText221() {
             return StringCache[244] ?? Decode(244, 5238, 6);
         }
 
-        public static string GetString245() {
+        public static string CachedText222() {
             return StringCache[245] ?? Decode(245, 5244, 28);
         }
 
-        public static string GetString246() {
+        public static string CachedText223() {
             return StringCache[246] ?? Decode(246, 5272, 7);
         }
 
-        public static string GetString247() {
+        public static string CachedText224() {
             return StringCache[247] ?? Decode(247, 5279, 23);
         }
 
-        public static string GetString248() {
+        public static string CachedText225() {
             return StringCache[248] ?? Decode(248, 5302, 7);
         }
 
-        public static string GetString249() {
+        public static string CachedText226() {
             return StringCache[249] ?? Decode(249, 5309, 29);
         }
 
-        public static string GetString250() {
+        public static string CachedText227() {
             return StringCache[250] ?? Decode(250, 5338, 9);
         }
 
-        public static string GetString251() {
+        public static string CachedText228() {
             return StringCache[251] ?? Decode(251, 5347, 7);
         }
 
-        public static string GetString252() {
+        public static string CachedText229() {
             return StringCache[252] ?? Decode(252, 5354, 19);
         }
 
-        public static string GetString253() {
+        public static string CachedText230() {
             return StringCache[253] ?? Decode(253, 5373, 18);
         }
 
-        public static string GetString254() {
+        public static string CachedText231() {
             return StringCache[254] ?? Decode(254, 5391, 19);
         }
 
-        public static string GetString255() {
+        public static string CachedText232() {
             return StringCache[255] ?? Decode(255, 5410, 14);
         }
 
-        public static string GetString256() {
+        public static string CachedText233() {
             return StringCache[256] ?? Decode(256, 5424, 16);
         }
 
-        public static string GetString257() {
+        public static string CachedText234() {
             return StringCache[257] ?? Decode(257, 5440, 7);
         }
 
-        public static string GetString258() {
+        public static string CachedText235() {
             return StringCache[258] ?? Decode(258, 5447, 4);
         }
 
-        public static string GetString259() {
+        public static string CachedText236() {
             return StringCache[259] ?? Decode(259, 5451, 9);
         }
 
-        public static string GetString260() {
+        public static string CachedText237() {
             return StringCache[260] ?? Decode(260, 5460, 6);
         }
 
-        public static string GetString261() {
+        public static string CachedText238() {
             return StringCache[261] ?? Decode(261, 5466, 9);
         }
 
-        public static string GetString262() {
+        public static string CachedText239() {
             return StringCache[262] ?? Decode(262, 5475, 6);
         }
 
-        public static string GetString263() {
+        public static string CachedText240() {
             return StringCache[263] ?? Decode(263, 5481, 26);
         }
 
-        public static string GetString264() {
+        public static string CachedText241() {
             return StringCache[264] ?? Decode(264, 5507, 26);
         }
 
-        public static string GetString265() {
+        public static string CachedText242() {
             return StringCache[265] ?? Decode(265, 5533, 7);
         }
 
-        public static string GetString266() {
+        public static string CachedText75() {
             return StringCache[266] ?? Decode(266, 5540, 44);
         }
 

@@ -1,0 +1,139 @@
+Imports _lorrefenAppForm
+
+Public Class DocumentTests
+    ''' <summary>An editor (a TextBox) for text documents, as an application joins one to the controls.</summary>
+    Class TextHost
+        Inherits Document0Controls(Of TextDocument)
+        Public ReadOnly Editor As New TextBox
+        Sub New(docs As TextDocuments, Optional btnNew As Control = Nothing, Optional btnSave As Control = Nothing, Optional tsmiNew As ToolStripMenuItem = Nothing, Optional tsmiSave As ToolStripMenuItem = Nothing, Optional tsmiClose As ToolStripMenuItem = Nothing, Optional label As Control = Nothing)
+            MyBase.New(docs, Nothing, btnNew, btnSave, Nothing, Nothing, Nothing, tsmiNew, tsmiSave, Nothing, tsmiClose, label)
+        End Sub
+        Public Overrides Sub LoadEditorToDocument(Optional doc As TextDocument = Nothing)
+            If doc Is Nothing Then doc = ActiveDocument
+            If doc IsNot Nothing AndAlso doc.Content <> Editor.Text Then doc.Content = Editor.Text
+        End Sub
+        Public Overrides Sub LoadDocumentToEditor(Optional doc As TextDocument = Nothing)
+            Editor.Text = If(ActiveDocument Is Nothing, "", ActiveDocument.Content)
+        End Sub
+    End Class
+
+    Shared Function TempFile(text As String) As String
+        Dim p = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName() & ".txt")
+        IO.File.WriteAllText(p, text)
+        Return p
+    End Function
+
+    Shared Function OpenToWrite(path As String) As IO.FileStream
+        Return New IO.FileStream(path, IO.FileMode.Open, IO.FileAccess.Write)
+    End Function
+
+    ''' <summary>Answers the next message box with the given button, as a user would click it.</summary>
+    Shared Sub AnswerMessageBox(answer As DialogResult)
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               Dim box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
+                               If box IsNot Nothing Then t.Stop() : box.DialogResult = answer
+                           End Sub
+        t.Start()
+    End Sub
+
+    <Fact>
+    Public Sub SdiNewOpenSaveAutoSaveCloseThroughButtonsAndMenus()
+        Dim path = TempFile("alpha")
+        Dim form As New Form, btnNew As New Button, btnSave As New Button, label As New Label With {.Text = "Doc"}
+        Dim tsmiSave As New ToolStripMenuItem, tsmiClose As New ToolStripMenuItem
+        form.Controls.AddRange({btnNew, btnSave, label})
+        form.Show()
+        Dim docs As New TextDocuments(True, {"txt", "log"})
+        Dim host As New TextHost(docs, btnNew, btnSave, Nothing, tsmiSave, tsmiClose, label)
+        btnNew.PerformClick()
+        Assert.Equal(1, docs.Count)
+        Assert.Equal("Doc | Untitled", label.Text)
+        ' What ClickOpen does once its dialog gives the path: in SDI the file replaces the new document.
+        docs.ActiveDocument = docs.Open(path)
+        Assert.Equal(1, docs.Count)
+        Assert.Equal("alpha", host.Editor.Text)
+        Assert.Equal("Doc | " & path, label.Text)
+        host.Editor.Text = "beta"
+        btnSave.PerformClick()
+        Assert.Equal("beta", IO.File.ReadAllText(path))
+        Assert.False(docs.ActiveDocument.Modified)
+        host.Editor.Text = "gamma"
+        tsmiSave.PerformClick()
+        Assert.Equal("gamma", IO.File.ReadAllText(path))
+        host.AutoSave = True
+        host.Editor.Text = "delta"
+        tsmiClose.PerformClick()
+        Assert.Equal("delta", IO.File.ReadAllText(path))
+        Assert.Equal(0, docs.Count)
+        Assert.Equal("Doc", label.Text)
+        Assert.Equal("", host.Editor.Text)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MultiDocumentCloseActivatesTheOtherAndPromptsForChanges()
+        Dim tsmiNew As New ToolStripMenuItem, tsmiClose As New ToolStripMenuItem
+        Dim docs As New TextDocuments(False, {"txt"})
+        Dim host As New TextHost(docs, Nothing, Nothing, tsmiNew, Nothing, tsmiClose)
+        Dim first = docs.Open(TempFile("one"))
+        docs.ActiveDocument = first
+        tsmiNew.PerformClick()
+        Assert.Equal(2, docs.Count)
+        Assert.NotSame(first, docs.ActiveDocument)
+        tsmiClose.PerformClick()
+        Assert.Same(first, docs.ActiveDocument)
+        Assert.Equal("one", host.Editor.Text)
+        ' A modified document asks before it closes: Cancel keeps it, No closes it unsaved.
+        first.Content = "two"
+        AnswerMessageBox(DialogResult.Cancel)
+        Assert.Equal(DialogResult.Cancel, host.CloseAll())
+        Assert.Equal(1, docs.Count)
+        AnswerMessageBox(DialogResult.No)
+        Assert.Equal(DialogResult.OK, host.CloseAll())
+        Assert.Equal(0, docs.Count)
+        Assert.Equal("one", IO.File.ReadAllText(first.FilePath))
+    End Sub
+
+    <Fact>
+    Public Sub LockedTextDocumentReadsWritesAndMovesItsLock()
+        Dim path = TempFile("held")
+        Dim docs As New TextDocuments(False, {"txt"}, True)
+        Dim doc = docs.Open(path)
+        Assert.Equal("held", doc.Content)
+        Assert.Throws(Of IO.IOException)(Sub() OpenToWrite(path))
+        doc.Content = "written"
+        doc.Save()
+        Using r As New IO.StreamReader(New IO.FileStream(path, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite))
+            Assert.Equal("written", r.ReadToEnd)
+        End Using
+        Dim newpath = path & ".txt"
+        doc.SaveAs(newpath)
+        OpenToWrite(path).Close()
+        Assert.Throws(Of IO.IOException)(Sub() OpenToWrite(newpath))
+        docs.Close(doc)
+        Assert.True(doc.Disposed)
+        Assert.Equal("written", IO.File.ReadAllText(newpath))
+    End Sub
+
+    <Fact>
+    Public Sub TextDocumentWithoutLockLeavesTheFileFree()
+        Dim path = TempFile("free")
+        Dim docs As New TextDocuments(True, {"txt"})
+        Dim doc = docs.Open(path)
+        Assert.False(doc.Modified)
+        IO.File.WriteAllText(path, "changed outside")
+        doc.Content = "mine"
+        Assert.True(doc.Modified)
+        doc.Save()
+        Assert.Equal("mine", IO.File.ReadAllText(path))
+    End Sub
+
+    <Fact>
+    Public Sub GetFilterSkipsEmptyEntries()
+        Assert.Equal("Files|*.txt;*.log", Commons1.GetFilter({"txt", "", "log"}))
+        Assert.Equal("Files|*.txt;*.log", Commons1.GetFilter("txt;log"))
+        Assert.Equal("", Commons1.GetFilter({""}))
+        Assert.Null(Commons1.GetFilter(CType(Nothing, String())))
+    End Sub
+End Class

@@ -5,8 +5,8 @@ Public Class DocumentTests
     Class TextHost
         Inherits Document0Controls(Of TextDocument)
         Public ReadOnly Editor As New TextBox
-        Sub New(docs As TextDocuments, Optional btnNew As Control = Nothing, Optional btnSave As Control = Nothing, Optional tsmiNew As ToolStripMenuItem = Nothing, Optional tsmiSave As ToolStripMenuItem = Nothing, Optional tsmiClose As ToolStripMenuItem = Nothing, Optional label As Control = Nothing)
-            MyBase.New(docs, Nothing, btnNew, btnSave, Nothing, Nothing, Nothing, tsmiNew, tsmiSave, Nothing, tsmiClose, label)
+        Sub New(docs As TextDocuments, Optional btnOpen As Control = Nothing, Optional btnNew As Control = Nothing, Optional btnSave As Control = Nothing, Optional tsmiNew As ToolStripMenuItem = Nothing, Optional tsmiSave As ToolStripMenuItem = Nothing, Optional tsmiSaveAs As ToolStripMenuItem = Nothing, Optional tsmiClose As ToolStripMenuItem = Nothing, Optional label As Control = Nothing)
+            MyBase.New(docs, btnOpen, btnNew, btnSave, Nothing, Nothing, Nothing, tsmiNew, tsmiSave, tsmiSaveAs, tsmiClose, label)
         End Sub
         Public Overrides Sub LoadEditorToDocument(Optional doc As TextDocument = Nothing)
             If doc Is Nothing Then doc = ActiveDocument
@@ -27,31 +27,45 @@ Public Class DocumentTests
         Return New IO.FileStream(path, IO.FileMode.Open, IO.FileAccess.Write)
     End Function
 
-    ''' <summary>Answers the next message box with the given button, as a user would click it.</summary>
-    Shared Sub AnswerMessageBox(answer As DialogResult)
+    ''' <summary>Does what a user does in the next modal dialog once it shows.</summary>
+    Shared Sub WhenDialogOpens(answer As Action(Of Form))
         Dim t As New Timer With {.Interval = 200}
         AddHandler t.Tick, Sub()
-                               Dim box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
-                               If box IsNot Nothing Then t.Stop() : box.DialogResult = answer
+                               Dim dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
+                               If dialog IsNot Nothing Then t.Stop() : answer(dialog)
                            End Sub
         t.Start()
+    End Sub
+
+    Shared Sub AnswerMessageBox(answer As DialogResult)
+        WhenDialogOpens(Sub(box) box.DialogResult = answer)
+    End Sub
+
+    ''' <summary>Types the path into the file dialog and clicks its Open or Save button.</summary>
+    Shared Sub AnswerFileDialog(path As String)
+        WhenDialogOpens(Sub(dialog)
+                            dialog.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+                            CType(dialog.AcceptButton, Button).PerformClick()
+                        End Sub)
     End Sub
 
     <Fact>
     Public Sub SdiNewOpenSaveAutoSaveCloseThroughButtonsAndMenus()
         Dim path = TempFile("alpha")
-        Dim form As New Form, btnNew As New Button, btnSave As New Button, label As New Label With {.Text = "Doc"}
+        Dim form As New Form, btnOpen As New Button, btnNew As New Button, btnSave As New Button, label As New Label With {.Text = "Doc"}
         Dim tsmiSave As New ToolStripMenuItem, tsmiClose As New ToolStripMenuItem
-        form.Controls.AddRange({btnNew, btnSave, label})
+        form.Controls.AddRange({btnOpen, btnNew, btnSave, label})
         form.Show()
         Dim docs As New TextDocuments(True, {"txt", "log"})
-        Dim host As New TextHost(docs, btnNew, btnSave, Nothing, tsmiSave, tsmiClose, label)
+        Dim host As New TextHost(docs, btnOpen, btnNew, btnSave, Nothing, tsmiSave, Nothing, tsmiClose, label)
         btnNew.PerformClick()
         Assert.Equal(1, docs.Count)
         Assert.Equal("Doc | Untitled", label.Text)
-        ' What ClickOpen does once its dialog gives the path: in SDI the file replaces the new document.
-        docs.ActiveDocument = docs.Open(path)
+        ' In SDI the opened file replaces the new document.
+        AnswerFileDialog(path)
+        btnOpen.PerformClick()
         Assert.Equal(1, docs.Count)
+        Assert.Equal(IO.Path.GetDirectoryName(path), host.PreviousBrowsingFolderPath)
         Assert.Equal("alpha", host.Editor.Text)
         Assert.Equal("Doc | " & path, label.Text)
         host.Editor.Text = "beta"
@@ -73,14 +87,21 @@ Public Class DocumentTests
 
     <Fact>
     Public Sub MultiDocumentCloseActivatesTheOtherAndPromptsForChanges()
-        Dim tsmiNew As New ToolStripMenuItem, tsmiClose As New ToolStripMenuItem
+        Dim tsmiNew As New ToolStripMenuItem, tsmiSaveAs As New ToolStripMenuItem, tsmiClose As New ToolStripMenuItem
         Dim docs As New TextDocuments(False, {"txt"})
-        Dim host As New TextHost(docs, Nothing, Nothing, tsmiNew, Nothing, tsmiClose)
+        Dim host As New TextHost(docs, Nothing, Nothing, Nothing, tsmiNew, Nothing, tsmiSaveAs, tsmiClose)
         Dim first = docs.Open(TempFile("one"))
         docs.ActiveDocument = first
         tsmiNew.PerformClick()
         Assert.Equal(2, docs.Count)
-        Assert.NotSame(first, docs.ActiveDocument)
+        Dim second = docs.ActiveDocument
+        Assert.NotSame(first, second)
+        host.Editor.Text = "new text"
+        Dim newpath = TempFile("") & ".txt"
+        AnswerFileDialog(newpath)
+        tsmiSaveAs.PerformClick()
+        Assert.Equal(newpath, second.FilePath)
+        Assert.Equal("new text", IO.File.ReadAllText(newpath))
         tsmiClose.PerformClick()
         Assert.Same(first, docs.ActiveDocument)
         Assert.Equal("one", host.Editor.Text)
@@ -121,6 +142,7 @@ Public Class DocumentTests
         Dim path = TempFile("free")
         Dim docs As New TextDocuments(True, {"txt"})
         Dim doc = docs.Open(path)
+        Assert.Same(doc, docs.Open(path))
         Assert.False(doc.Modified)
         IO.File.WriteAllText(path, "changed outside")
         doc.Content = "mine"

@@ -192,8 +192,9 @@ namespace Autodesk.AutoCAD.DatabaseServices
 
         /// <summary>The extents of model space, worked out from its entities; an empty model
         /// space gives min 1E20 and max -1E20, as the host's.</summary>
-        public Point3d Extmin => ExtentsOf(Find(Find(blockTable).Find(BlockTableRecord.ModelSpace).handle)).MinPoint;
-        public Point3d Extmax => ExtentsOf(Find(Find(blockTable).Find(BlockTableRecord.ModelSpace).handle)).MaxPoint;
+        public Point3d Extmin => ModelExtents.MinPoint;
+        public Point3d Extmax => ModelExtents.MaxPoint;
+        private Extents3d ModelExtents => ExtentsOf(Find(blockTable).Find(BlockTableRecord.ModelSpace));
 
         /// <summary>The viewport entities of the paper layouts, by tab order; without
         /// paperspaceVportsOnly also the model-space viewport records.</summary>

@@ -28,22 +28,22 @@ Public Class DocumentTests
     End Function
 
     ''' <summary>Does what a user does in the next modal dialog once it shows.</summary>
-    Shared Sub WhenDialogOpens(answer As Action(Of Form))
-        Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               Dim dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
-                               If dialog IsNot Nothing Then t.Stop() : answer(dialog)
-                           End Sub
-        t.Start()
+    Shared Sub WhenDialogOpens(Of T As Form)(answer As Action(Of T))
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   Dim dialog = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Modal AndAlso f.Visible)
+                                   If dialog IsNot Nothing Then timer.Stop() : answer(dialog)
+                               End Sub
+        timer.Start()
     End Sub
 
     Shared Sub AnswerMessageBox(answer As DialogResult)
-        WhenDialogOpens(Sub(box) box.DialogResult = answer)
+        WhenDialogOpens(Of Form)(Sub(box) box.DialogResult = answer)
     End Sub
 
     ''' <summary>Types the path into the file dialog and clicks its Open or Save button.</summary>
     Shared Sub AnswerFileDialog(path As String)
-        WhenDialogOpens(Sub(dialog)
+        WhenDialogOpens(Of Form)(Sub(dialog)
                             dialog.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
                             CType(dialog.AcceptButton, Button).PerformClick()
                         End Sub)

@@ -182,22 +182,10 @@ Public Class ToolboxTests
         Next
     End Sub
 
-    ''' <summary>Acts on the next dialog of type T once it shows, as a user would.</summary>
-    Shared Sub WhenShown(Of T As Form)(act As Action(Of T))
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   Dim dialog As T = Application.OpenForms.OfType(Of T).FirstOrDefault()
-                                   If dialog Is Nothing OrElse Not dialog.Visible Then Exit Sub
-                                   timer.Stop()
-                                   act(dialog)
-                               End Sub
-        timer.Start()
-    End Sub
-
     <Fact>
     Sub FilterDialogReturnsTheFilterAndPutsItOnTopOfTheRecent()
         Dim recent As String = "A*" & vbLf & "W*,Door"
-        WhenShown(Of FilterDialog)(Sub(d)
+        DocumentTests.WhenDialogOpens(Of FilterDialog)(Sub(d)
                                        d.lbRecent.SelectedIndex = 1
                                        d.lbNames.SelectedIndex = 0
                                        d.cmdOK.PerformClick()
@@ -205,14 +193,14 @@ Public Class ToolboxTests
         Assert.Equal("W*,Door,Door", Commons2.ShowFilterDialog("D*", New List(Of String) From {"Door", "Window"}, recent, "", True))
         Assert.Equal("W*,Door,Door" & vbLf & "A*" & vbLf & "W*,Door", recent)
 
-        WhenShown(Of FilterDialog)(Sub(d)
+        DocumentTests.WhenDialogOpens(Of FilterDialog)(Sub(d)
                                        d.lbNames.SelectedIndex = 1
                                        d.cmdOK.PerformClick()
                                    End Sub)
         Assert.Equal("Window", Commons2.ShowFilterDialog("D*", New List(Of String) From {"Door", "Window"}, recent, "", False))
         Assert.StartsWith("Window" & vbLf & "W*,Door,Door", recent)
 
-        WhenShown(Of FilterDialog)(Sub(d) d.DialogResult = DialogResult.Cancel)
+        DocumentTests.WhenDialogOpens(Of FilterDialog)(Sub(d) d.DialogResult = DialogResult.Cancel)
         Assert.Equal("", Commons2.ShowFilterDialog("D*", Nothing, recent, "", False))
         Assert.StartsWith("Window" & vbLf, recent)
     End Sub

@@ -1,5 +1,8 @@
 Imports _lorrefenAppForm
 
+' Windows Forms under Mono keeps one set of open forms, so the test classes run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Class DocumentTests
     ''' <summary>An editor (a TextBox) for text documents, as an application joins one to the controls.</summary>
     Class TextHost

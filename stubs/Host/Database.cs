@@ -38,6 +38,7 @@ namespace Autodesk.AutoCAD.DatabaseServices
         public Database Database { get; }
         public Handle Handle { get; }
         public bool IsNull => Database is null;
+        public bool IsErased => !IsNull && (Database.Find(Handle)?.erased ?? true);
 
         /// <summary>Opens the object through the top transaction of its database.</summary>
         public DBObject GetObject(OpenMode mode) =>
@@ -91,6 +92,8 @@ namespace Autodesk.AutoCAD.DatabaseServices
         {
             if (id.IsNull) throw new InvalidOperationException("eNullObjectId");
             var obj = id.Database.Find(id.Handle) ?? throw new InvalidOperationException("eWasErased");
+            if (obj.erased && !openErased) throw new InvalidOperationException("eWasErased");
+            if (mode == OpenMode.ForWrite) obj.CheckWritable();
             Save(obj);
             return obj;
         }
@@ -219,7 +222,9 @@ namespace Autodesk.AutoCAD.DatabaseServices
         public void WblockCloneObjects(ObjectIdCollection identifiers, ObjectId id, IdMapping mapping, DuplicateRecordCloning cloning, bool deferTranslation) =>
             CloneInto(identifiers, id, mapping, cloning);
 
-        private void CloneInto(ObjectIdCollection identifiers, ObjectId owner, IdMapping mapping, DuplicateRecordCloning cloning)
+        /// <summary>Clones each object with what it owns (a block reference its attributes); into
+        /// another database the block definitions that the clones show come along by name.</summary>
+        private void CloneInto(IEnumerable<ObjectId> identifiers, ObjectId owner, IdMapping mapping, DuplicateRecordCloning cloning)
         {
             var destination = owner.Database;
             foreach (var id in identifiers)
@@ -227,10 +232,36 @@ namespace Autodesk.AutoCAD.DatabaseServices
                 var source = Find(id.Handle);
                 var clone = DrawingFile.Copy(source);
                 if (destination != this && clone is Entity entity)
+                {
                     foreach (var name in entity.LayerNames) CloneLayer(name, destination, cloning);
+                    if (clone is BlockReference reference)
+                    {
+                        reference.block = CloneBlock(reference.block, destination, mapping);
+                        if (reference.dynamicBlock.Value != 0) reference.dynamicBlock = CloneBlock(reference.dynamicBlock, destination, mapping);
+                    }
+                    if (clone is MLeader leader && leader.blockContent.Value != 0)
+                    {
+                        var block = CloneBlock(leader.blockContent, destination, mapping);
+                        leader.attributes = leader.attributes.ToDictionary(a => destination.Find(block).Items().OfType<AttributeDefinition>()
+                            .First(d => d.Tag == ((AttributeDefinition)Find(new Handle(Convert.ToInt64(a.Key, 16)))).Tag).handle.ToString(), a => a.Value);
+                        leader.blockContent = block;
+                    }
+                }
                 destination.Add(owner.Handle, clone);
                 mapping.pairs[id] = clone.ObjectId;
+                if (source is Entity && source.entries != null) CloneInto(source.Ids().ToList(), clone.ObjectId, mapping, cloning);
             }
+        }
+
+        /// <summary>The block of that name in the destination; a copy of this one when it has none.</summary>
+        private Handle CloneBlock(Handle handle, Database destination, IdMapping mapping)
+        {
+            var block = Find(handle);
+            var existing = destination.Find(destination.blockTable).Find(block.EntryName);
+            if (existing != null) return existing.handle;
+            var copy = destination.Add(destination.blockTable, DrawingFile.Copy(block));
+            CloneInto(block.Ids().ToList(), copy.ObjectId, mapping, DuplicateRecordCloning.Ignore);
+            return copy.handle;
         }
 
         private void CloneLayer(string name, Database destination, DuplicateRecordCloning cloning)
@@ -252,6 +283,13 @@ namespace Autodesk.AutoCAD.DatabaseServices
             DrawingFile.Read(this, fileName);
             Filename = fileName;
         }
+
+        /// <summary>The id of the object of the handle; an unknown handle throws.</summary>
+        public ObjectId GetObjectId(bool createIfNotFound, Handle objHandle, int identifier) =>
+            Find(objHandle) != null ? Id(objHandle) : throw new ArgumentException("eUnknownHandle: " + objHandle);
+
+        /// <summary>The stand-in reads the whole file at once, so there is nothing left to read.</summary>
+        public void CloseInput(bool closeFile) { }
 
         public void SaveAs(string fileName, DwgVersion version)
         {

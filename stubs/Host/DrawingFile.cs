@@ -21,6 +21,16 @@
 //     "ViewCenter": [50, 25], "CustomScale": 1, "FrozenLayers": ["Walls"] }
 //   { "Type": "Layout", "Handle": "50", "LayoutName": "Model", "ModelType": true, "Block": "20", "TabOrder": 0 }
 //   { "Type": "PlotSettings", "PlotSettingsName": "A3", "CanonicalMediaName": "ISO_A3", "PlotConfigurationName": "Plotter.pc3" }
+// Blocks (see Blocks.cs): a definition holds its entities and attribute definitions (their
+// "Owner" is its handle); a reference names its "Block" (and the "DynamicBlock" behind an
+// anonymous one), holds the values of dynamic "Properties" and owns its attribute references:
+//   { "Type": "BlockTableRecord", "Handle": "30", "Name": "Desk", "DynamicProperties": [ { "Name": "Width",
+//     "UnitsType": "Distance", "Value": 1200, "AllowedValues": [1200, 1600] } ] }
+//   { "Type": "AttributeDefinition", "Owner": "30", "Tag": "TAG", "Prompt": "Tag", "TextString": "D-0" }
+//   { "Type": "BlockReference", "Handle": "50", "Block": "30", "Position": [100, 0, 0], "Properties": { "Width": 1600 } }
+//   { "Type": "AttributeReference", "Owner": "50", "Tag": "TAG", "TextString": "%<\\AcVar Filename>%", "IsMText": false }
+//   { "Type": "MLeader", "BlockContent": "36", "BlockPosition": [50, 50, 0], "Attributes": { "37": "R-7" } }
+// (an MLeader keeps the values of its block's attributes by the handle of their definitions).
 // "Owner" is the handle of the block that holds an entity; it may be left out for table records,
 // layouts and page setups (their table or dictionary) and for model-space entities. The order in
 // the file is the order in the tables and blocks. A layout's "Block" is its block; "ModelType"

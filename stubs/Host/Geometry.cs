@@ -40,6 +40,7 @@ namespace Autodesk.AutoCAD.Geometry
         public static Point3d Origin => new Point3d(0, 0, 0);
         public Point3d Add(Vector3d v) => new Point3d(X + v.X, Y + v.Y, Z + v.Z);
         public Point3d TransformBy(Matrix3d m) => m.Apply(X, Y, Z, 1);
+        public Vector3d GetVectorTo(Point3d p) => p - this;
         public static Vector3d operator -(Point3d a, Point3d b) => new Vector3d(a.X - b.X, a.Y - b.Y, a.Z - b.Z);
         public override string ToString() => $"({X:0.####},{Y:0.####},{Z:0.####})";
     }

@@ -13,6 +13,7 @@ namespace Autodesk.AutoCAD.DatabaseServices
         [JsonProperty("Owner")] internal Handle owner;
         /// <summary>The handles of the owned objects, in order; null when the object owns none.</summary>
         [JsonProperty("Entries", NullValueHandling = NullValueHandling.Ignore)] internal List<Handle> entries;
+        [JsonProperty("Erased", DefaultValueHandling = DefaultValueHandling.Ignore)] internal bool erased;
         internal Database database;
 
         public Database Database => database;
@@ -20,19 +21,34 @@ namespace Autodesk.AutoCAD.DatabaseServices
         public ObjectId ObjectId => database is null ? ObjectId.Null : database.Id(handle);
         public ObjectId OwnerId => database is null || owner.Value == 0 ? ObjectId.Null : database.Id(owner);
 
+        public bool IsErased => erased;
+
         /// <summary>Opens for write: from here on the top transaction can undo the changes.</summary>
-        public void UpgradeOpen() => database?.TransactionManager.TopTransaction?.Save(this);
+        public void UpgradeOpen()
+        {
+            CheckWritable();
+            database?.TransactionManager.TopTransaction?.Save(this);
+        }
+        /// <summary>Throws when the object may not be opened for write.</summary>
+        internal virtual void CheckWritable() { }
+
+        /// <summary>Marks it erased: its owner and the file leave it out; an abort brings it back.</summary>
+        public void Erase()
+        {
+            UpgradeOpen();
+            erased = true;
+        }
 
         /// <summary>The name that the object stands under in its table or dictionary.</summary>
         internal virtual string EntryName => null;
 
-        internal IEnumerable<DBObject> Items() => entries.Select(h => database.Find(h)).Where(o => o != null);
+        internal IEnumerable<DBObject> Items() => entries.Select(h => database.Find(h)).Where(o => o != null && !o.erased);
         internal IEnumerable<ObjectId> Ids() => Items().Select(o => o.ObjectId);
         internal DBObject Find(string name) => Items().FirstOrDefault(o => string.Equals(o.EntryName, name, StringComparison.OrdinalIgnoreCase));
         internal void Append(DBObject child)
         {
             if (entries is null) throw new InvalidOperationException("eInvalidOwnerObject");
-            UpgradeOpen();
+            database.TransactionManager.TopTransaction?.Save(this);
             child.owner = handle;
             entries.Add(child.handle);
         }
@@ -72,6 +88,11 @@ namespace Autodesk.AutoCAD.DatabaseServices
         public const string ModelSpace = "*Model_Space";
         public const string PaperSpace = "*Paper_Space";
         public BlockTableRecord() { entries = new List<Handle>(); }
+        /// <summary>The properties of a dynamic block (see Blocks.cs); null for a plain block.</summary>
+        [JsonProperty(NullValueHandling = NullValueHandling.Ignore)] public List<DynamicPropertyDefinition> DynamicProperties { get; set; }
+        public bool IsDynamicBlock => DynamicProperties?.Count > 0;
+        public bool IsAnonymous => Name.StartsWith("*") && !IsLayout;
+        public bool HasAttributeDefinitions => Items().OfType<AttributeDefinition>().Any();
         public ObjectId LayoutId =>
             database?.Find(database.layouts).Items().Cast<Layout>().FirstOrDefault(l => l.block.Value == handle.Value)?.ObjectId ?? ObjectId.Null;
         public bool IsLayout => !LayoutId.IsNull;
@@ -166,6 +187,16 @@ namespace Autodesk.AutoCAD.DatabaseServices
     {
         [JsonProperty] public string Layer { get; set; } = "0";
         public ObjectId BlockId => OwnerId;
+        /// <summary>The name of the block that holds it.</summary>
+        public string BlockName => (database?.Find(owner) as SymbolTableRecord)?.Name ?? "";
+        public ObjectId LayerId => database.Find(database.layerTable).Find(Layer)?.ObjectId ?? ObjectId.Null;
+        /// <summary>An entity on a locked layer cannot be opened for write, as in the host.</summary>
+        internal override void CheckWritable()
+        {
+            if (database != null && (database.Find(database.layerTable).Find(Layer) as LayerTableRecord)?.IsLocked == true)
+                throw new InvalidOperationException("eOnLockedLayer: " + Layer);
+        }
+        public virtual void TransformBy(Matrix3d transform) => throw new InvalidOperationException("eNotApplicable");
         /// <summary>An entity with no geometry throws, as the host's.</summary>
         public virtual Extents3d GeometricExtents => throw new InvalidOperationException("eInvalidExtents");
         /// <summary>The layers a clone into another drawing takes along.</summary>

@@ -56,7 +56,7 @@ Public Class Commons2
     ''' that is neither, [...] one of those listed ([~...] one not listed), and "`" takes the next
     ''' character as it is.
     ''' </summary>
-    Friend Shared Function WildcardMatch(ByVal text As String, ByVal pattern As String) As Boolean
+    Public Shared Function WildcardMatch(ByVal text As String, ByVal pattern As String) As Boolean
         For Each p As String In pattern.Split(","c)
             Dim negate As Boolean = p.StartsWith("~")
             Dim rx As New Text.StringBuilder("^")

@@ -144,8 +144,13 @@ Public Class datagridSpreadsheet
         If filterrow IsNot Nothing AndAlso e.RowIndex = filterrow.Index Then
             RunFilter()
         Else
+            CellEdited(DataGridView.Rows(e.RowIndex).Cells(e.ColumnIndex))
             OnModified()
         End If
+    End Sub
+
+    ''' <summary>A cell outside the filter row has a new value; Modified is raised next.</summary>
+    Protected Overridable Sub CellEdited(ByVal cell As DataGridViewCell)
     End Sub
 
     ' The sheet sorts itself, so that the filter row stays on top.

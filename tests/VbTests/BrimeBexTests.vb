@@ -22,10 +22,13 @@ Public Class BrimeBexTests
     End Sub
 
     ''' <summary>A copy of a test drawing (Drawings here, or the C# tests' Sheets.dwg) in the temp folder.</summary>
-    Function CopyOf(name As String, <CallerFilePath> Optional here As String = "") As String
-        Dim folder = IO.Path.Combine(IO.Path.GetDirectoryName(here), If(name = "Sheets.dwg", "../CsTests/Drawings", "Drawings"))
+    Shared Function TestDrawing(name As String, <CallerFilePath> Optional here As String = "") As String
+        Return IO.Path.Combine(IO.Path.GetDirectoryName(here), If(name = "Sheets.dwg", "../CsTests/Drawings", "Drawings"), name)
+    End Function
+
+    Function CopyOf(name As String) As String
         Dim path = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".dwg")
-        IO.File.Copy(IO.Path.Combine(folder, name), path)
+        IO.File.Copy(TestDrawing(name), path)
         files.Add(path)
         Return path
     End Function

@@ -19,6 +19,16 @@ Namespace My.Resources
         Friend Const message51 As String = "Dynamic property"
         ''' <summary>The tooltip of a cell whose value carries field or format codes.</summary>
         Friend Const message57 As String = "The value holds fields or formatting codes: they are written back with it."
+        ''' <summary>The sheet's log and the status of a drawing.</summary>
+        Friend Const msgRead As String = "{0}: {1} block(s) read."
+        Friend Const msgBlocks As String = "{0} block(s)"
+        Friend Const msgApplied As String = "{0}: {1} block(s) written."
+        Friend Const msgWrittenBlocks As String = "{0} block(s) written"
+        Friend Const msgError As String = "{0}: error: {1}"
+        Friend Const msgNotFound As String = "Block {0} not found."
+        Friend Const msgCanceled As String = "Canceled."
+        Friend Const msgWritten As String = "Written: {0}"
+        Friend Const msgLockedLayers As String = "Blocks to be written are on locked layers ({0}). Unlock these layers to write them, and lock them again?"
     End Module
 
     ''' <summary>

@@ -537,7 +537,7 @@ Public Class dgvAttributesSpreadsheet
         For Each b As BrefData In rows
             Dim row As New DataGridViewRow With {.Tag = b}
             row.CreateCells(grid)
-            Dim keys As String() = {HandleText(b), IO.Path.GetFileName(b.parent.DwgPath), b.layout, b.EffectiveName}
+            Dim keys As String() = {HandleText(b), IO.Path.GetFileName(b.parent.DwgPath), If(b.layout, ""), b.EffectiveName}
             For i As Integer = 0 To grid.Columns.Count - 1
                 Dim cell As DataGridViewCell = row.Cells(i)
                 Dim att As AttData = If(i < keyColumns, Nothing, Shown(b).FirstOrDefault(Function(a) a.TagFull() = grid.Columns(i).Name))

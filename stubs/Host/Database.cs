@@ -289,6 +289,7 @@ namespace Autodesk.AutoCAD.DatabaseServices
             nextHandle = 1;
             CreateTables();
             DrawingFile.Read(this, fileName);
+            if (!variables.ContainsKey("CVPORT")) variables["CVPORT"] = 2;
             Filename = fileName;
         }
 

@@ -1,3 +1,4 @@
+' Stand-in for the maker's activation password of Commons3, which is not in these sources (see README).
 Namespace Computing_How_Hard
     ''' <summary>
     ''' The strings that Commons3 keeps out of sight.

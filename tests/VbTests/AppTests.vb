@@ -20,13 +20,11 @@ Public Class AppTests
     Sub New()
         BrimeBex.Properties.Settings.Default.DefaultDocBAE = ""
         BrimeBex.Properties.Settings.Default.ExportDefault = False
-        IO.Directory.CreateDirectory(folder)
+        Dim copies = BrimeBexTests.CopiesIn(folder)
+        a = copies(0)
+        b = copies(1)
         ' Mono's file dialog opens on the desktop folder and, where there is none, never takes a typed path.
         IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
-        a = IO.Path.Combine(folder, "A.dwg")
-        b = IO.Path.Combine(folder, "B.dwg")
-        IO.File.Copy(BrimeBexTests.TestDrawing("Blocks.dwg"), a)
-        IO.File.Copy(BrimeBexTests.TestDrawing("Blocks.dwg"), b)
         ' The Excel export shows its file through the stand-in for the Windows file browser.
         Dim explorer = IO.Path.GetFullPath(IO.Path.Combine(IO.Path.GetDirectoryName(BrimeBexTests.TestDrawing("Blocks.dwg")), "../../../stubs/Explorer"))
         If Not Environment.GetEnvironmentVariable("PATH").Contains(explorer) Then Environment.SetEnvironmentVariable("PATH", explorer & IO.Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
@@ -37,9 +35,7 @@ Public Class AppTests
     Public Sub Dispose() Implements IDisposable.Dispose
         If form.dgvAttSheet IsNot Nothing AndAlso form.dgvAttSheet.IsModified() Then DocumentTests.AnswerMessageBox(DialogResult.OK)
         form.Close()
-        For Each doc As Document In AcApp.DocumentManager.Cast(Of Object).ToList()
-            DocumentExtension.CloseAndDiscard(doc)
-        Next
+        BrimeBexTests.CloseDocuments()
         IO.Directory.Delete(folder, True)
     End Sub
 
@@ -92,6 +88,9 @@ Public Class AppTests
                                                            shown = d.chPosition.Checked
                                                            d.chPosition.Checked = True
                                                            d.chShowLengthImperials.Checked = True
+                                                           d.chDynProps.Checked = True
+                                                           d.chNaturalSorting.Checked = True
+                                                           d.cbLengthPrec.Text = "0.1"
                                                            d.chExportDefault.Checked = True
                                                            d.txExportDefault.Text = export
                                                            d.cmdOK.PerformClick()
@@ -100,7 +99,8 @@ Public Class AppTests
         Assert.False(shown)
         Assert.True(dgvAttributesSpreadsheet.EditPositions)
         Assert.Equal("10""", CStr(form.dgvSpreadsheet.Rows(1).Cells("~*POSITION X").Value))
-        Assert.True(form.dgvSpreadsheet.Columns("~*POSITION X").Visible)
+        Assert.True(form.dgvSpreadsheet.Columns("~*POSITION X").Visible AndAlso form.dgvSpreadsheet.Columns("~*WIDTH").Visible)
+        Assert.Equal(("0.1", True), (dgvAttributesSpreadsheet.Precision, form.dgvAttSheet.NaturalSort))
         ImportExport(0)
         Assert.True(IO.File.Exists(export))
     End Sub
@@ -153,6 +153,9 @@ Public Class AppTests
         Assert.Equal({a, b}, Files().AllFiles(False))
         Assert.True(Field(Of CheckBox)("chQuickScan").Checked)
         Assert.Equal(6, RowsShown().Length)
+        Field(Of CheckBox)("chAttSync").Checked = True
+        Click("mnuSave")
+        Assert.Contains("""ATTSYNC"":true", IO.File.ReadAllText(bae).Replace(" ", ""))
         Assert.True(Field(Of ToolStripMenuItem)("mnuClose").Enabled)
         Click("mnuClose")
         Assert.Empty(Files().AllFiles(False))
@@ -256,6 +259,7 @@ Public Class AppTests
             Assert.Equal({StringTable.CachedText113, StringTable.CachedText114, StringTable.CachedText103, StringTable.CachedText137, StringTable.CachedText115},
                          Enumerable.Range(1, 5).Select(Function(c) CStr(ws.Cells(1, c).Value)))
             Assert.Equal(({"40", a, "A-101"}), {CStr(ws.Cells(2, 1).Value), CStr(ws.Cells(2, 3).Value), CStr(ws.Cells(2, 6).Value)})
+            Assert.Equal(("FF0000FF", "FFF0F8FF"), (ws.Cells(1, 1).Style.Fill.BackgroundColor.Rgb, ws.Cells(2, 6).Style.Fill.BackgroundColor.Rgb))
             ws.Cells(2, 6).Value = "A-200"
             pck.Save()
         End Using

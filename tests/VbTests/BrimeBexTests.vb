@@ -15,11 +15,25 @@ Public Class BrimeBexTests
     ReadOnly files As New List(Of String)
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        CloseDocuments()
+        files.ForEach(AddressOf IO.File.Delete)
+    End Sub
+
+    Shared Sub CloseDocuments()
         For Each doc As Autodesk.AutoCAD.ApplicationServices.Document In Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.Cast(Of Object).ToList()
             Autodesk.AutoCAD.ApplicationServices.DocumentExtension.CloseAndDiscard(doc)
         Next
-        files.ForEach(AddressOf IO.File.Delete)
     End Sub
+
+    ''' <summary>Makes the folder with two copies of Blocks.dwg in it, A.dwg and B.dwg.</summary>
+    Shared Function CopiesIn(folder As String) As String()
+        IO.Directory.CreateDirectory(folder)
+        Dim paths = {"A.dwg", "B.dwg"}.Select(Function(n) IO.Path.Combine(folder, n)).ToArray()
+        For Each path In paths
+            IO.File.Copy(TestDrawing("Blocks.dwg"), path)
+        Next
+        Return paths
+    End Function
 
     ''' <summary>A copy of a test drawing (Drawings here, or the C# tests' Sheets.dwg) in the temp folder.</summary>
     Shared Function TestDrawing(name As String, <CallerFilePath> Optional here As String = "") As String

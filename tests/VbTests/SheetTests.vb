@@ -28,18 +28,13 @@ Public Class SheetTests
         AddHandler sheet.LogSumOnDrawing, Sub(path As String, text As String) status(IO.Path.GetFileName(path)) = text
         dgvAttributesSpreadsheet.EditPositions = True
         dgvAttributesSpreadsheet.EditDynProps = True
-        IO.Directory.CreateDirectory(folder)
-        a = IO.Path.Combine(folder, "A.dwg")
-        b = IO.Path.Combine(folder, "B.dwg")
-        For Each path In {a, b}
-            IO.File.Copy(BrimeBexTests.TestDrawing("Blocks.dwg"), path)
-        Next
+        Dim copies = BrimeBexTests.CopiesIn(folder)
+        a = copies(0)
+        b = copies(1)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each doc As Document In AcApp.DocumentManager.Cast(Of Object).ToList()
-            DocumentExtension.CloseAndDiscard(doc)
-        Next
+        BrimeBexTests.CloseDocuments()
         dgvAttributesSpreadsheet.Canceled = False
         form.Close()
         IO.Directory.Delete(folder, True)

@@ -179,7 +179,7 @@ Public Class dgvAttributesSpreadsheet
     ''' references hold no attribute. Drawings loaded already are kept unless reload; other
     ''' wildcards read all again.
     ''' </summary>
-    Public Overloads Sub Load(ByVal wildcards As String, ByVal paths As List(Of String), ByVal allLayouts As Boolean, ByVal nestedBlocks As Boolean,
+    Public Sub Load(ByVal wildcards As String, ByVal paths As List(Of String), ByVal allLayouts As Boolean, ByVal nestedBlocks As Boolean,
                               ByVal quickScan As Boolean, ByVal mleader As Boolean, ByVal mleaderAll As Boolean, ByVal reload As Boolean)
         If wildcards <> mWildCards AndAlso mWildCards <> "" Then
             paths = paths.Union(LoadedPaths(), StringComparer.OrdinalIgnoreCase).ToList()

@@ -17,14 +17,12 @@ Public Class SheetTests
     ReadOnly cancel As New Button
     ReadOnly sheet As dgvAttributesSpreadsheet
     ReadOnly status As New Dictionary(Of String, String)
-    ReadOnly log As New List(Of String)
     ReadOnly a, b As String
 
     Sub New()
         form.Controls.AddRange({grid, cancel})
         form.Show()
         sheet = New dgvAttributesSpreadsheet(grid, New ProgressBar, cancel)
-        AddHandler sheet.Log, Sub(text As String, isError As Boolean) log.Add(text)
         AddHandler sheet.LogSumOnDrawing, Sub(path As String, text As String) status(IO.Path.GetFileName(path)) = text
         dgvAttributesSpreadsheet.EditPositions = True
         dgvAttributesSpreadsheet.EditDynProps = True

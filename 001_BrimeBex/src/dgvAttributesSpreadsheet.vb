@@ -257,9 +257,7 @@ Public Class dgvAttributesSpreadsheet
                     End If
                     If b IsNot Nothing Then found.Add(b)
                 Next
-                ' Quick Scan: a block without attribute definitions whose first (up to ten) references hold no attribute.
-                If quickScan Then found.RemoveAll(Function(b) skip.Contains(b.BlockName) OrElse (Not b.isLeader AndAlso Not HasAttributeDefinitions(b, dwg) AndAlso
-                                                        b.parent.brefDatas.Take(10).All(Function(r) r.attDatas.All(Function(a) a.IsPositionOrDynProp))))
+                If quickScan Then found.RemoveAll(Function(b) Not b.isLeader AndAlso QuickScanSkips(b.parent, dwg))
             End Using
             Dim at As Integer = rows.FindIndex(Function(r) String.Equals(r.parent.DwgPath, path, StringComparison.OrdinalIgnoreCase))
             rows.RemoveAll(Function(r) String.Equals(r.parent.DwgPath, path, StringComparison.OrdinalIgnoreCase))
@@ -273,8 +271,10 @@ Public Class dgvAttributesSpreadsheet
         End Try
     End Sub
 
-    Private Shared Function HasAttributeDefinitions(ByVal b As BrefData, ByVal dwg As AcadDrawing) As Boolean
-        Return DirectCast(dwg.Transaction.GetObject(dwg.Blocks(OpenMode.ForRead)(b.BlockName), OpenMode.ForRead), BlockTableRecord).HasAttributeDefinitions
+    ''' <summary>Quick Scan leaves the block out: it has no attribute definitions and its first (up to ten) references hold no attribute.</summary>
+    Private Shared Function QuickScanSkips(ByVal def As BdefData, ByVal dwg As AcadDrawing) As Boolean
+        Return Not DirectCast(dwg.Transaction.GetObject(dwg.Blocks(OpenMode.ForRead)(def.BlockName), OpenMode.ForRead), BlockTableRecord).HasAttributeDefinitions AndAlso
+            def.brefDatas.Take(10).All(Function(r) r.attDatas.All(Function(a) a.IsPositionOrDynProp))
     End Function
 
     Private Shared Function Bdef(ByVal bdefs As Dictionary(Of String, BdefData), ByVal path As String, ByVal name As String, ByVal effective As String) As BdefData
@@ -291,8 +291,7 @@ Public Class dgvAttributesSpreadsheet
         Dim name As String = abref.BlockReference.Name
         If Not Matches(name, abref.EffectiveName(), filter) OrElse skip.Contains(name) Then Return Nothing
         Dim def As BdefData = Bdef(bdefs, path, name, abref.EffectiveName())
-        If quickScan AndAlso def.brefDatas.Count >= 10 AndAlso Not HasAttributeDefinitions(def.brefDatas(0), abref.Drawing) AndAlso
-            def.brefDatas.All(Function(r) r.attDatas.All(Function(a) a.IsPositionOrDynProp)) Then
+        If quickScan AndAlso def.brefDatas.Count >= 10 AndAlso QuickScanSkips(def, abref.Drawing) Then
             skip.Add(name)
             Return Nothing
         End If

@@ -139,7 +139,6 @@ namespace Autodesk.AutoCAD.DatabaseServices
         [JsonProperty] public string Prompt { get; set; } = "";
         [JsonProperty(DefaultValueHandling = DefaultValueHandling.Ignore)] public bool Constant { get; set; }
         public bool IsMTextAttributeDefinition => isMText;
-        public MText MTextAttributeDefinition => AsMText();
     }
 
     public class AttributeReference : DBText
@@ -229,8 +228,6 @@ namespace Autodesk.AutoCAD.DatabaseServices
     {
         private readonly List<DynamicBlockReferenceProperty> properties;
         internal DynamicBlockReferencePropertyCollection(List<DynamicBlockReferenceProperty> properties) { this.properties = properties; }
-        public int Count => properties.Count;
-        public DynamicBlockReferenceProperty this[int index] => properties[index];
         public IEnumerator GetEnumerator() => properties.GetEnumerator();
     }
 
@@ -315,11 +312,7 @@ namespace Autodesk.AutoCAD.DatabaseServices
         [JsonProperty] public Point3d BlockPosition { get; set; }
         [JsonProperty("Attributes")] internal Dictionary<string, string> attributes = new Dictionary<string, string>();
 
-        public ObjectId BlockContentId
-        {
-            get => blockContent.Value == 0 ? ObjectId.Null : database.Id(blockContent);
-            set => blockContent = value.Handle;
-        }
+        public ObjectId BlockContentId => blockContent.Value == 0 ? ObjectId.Null : database.Id(blockContent);
 
         /// <summary>A copy of the attribute of the definition, with the leader's value.</summary>
         public AttributeReference GetBlockAttribute(ObjectId attributeDefinitionId)

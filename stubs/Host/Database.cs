@@ -57,13 +57,12 @@ namespace Autodesk.AutoCAD.DatabaseServices
     public class IdMapping : DisposableWrapper
     {
         internal readonly Dictionary<ObjectId, ObjectId> pairs = new Dictionary<ObjectId, ObjectId>();
-        public IdPair this[ObjectId key] => new IdPair(key, pairs[key]);
+        public IdPair this[ObjectId key] => new IdPair(pairs[key]);
     }
 
     public struct IdPair
     {
-        internal IdPair(ObjectId key, ObjectId value) { Key = key; Value = value; }
-        public ObjectId Key { get; }
+        internal IdPair(ObjectId value) { Value = value; }
         public ObjectId Value { get; }
     }
 

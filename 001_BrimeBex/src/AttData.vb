@@ -374,7 +374,7 @@ Public Class AttData
         prompt = attdef.Prompt
         mValue = textstring
         mtextCode = textcodestring
-        hasFields = AcadAttributeCommons.TextStringHasFormat(mtextCode)
+        hasFields = AcadAttributeCommons.TextStringHasFields(mtextCode)
         layer = attdef.Layer
         If hasFields Then
         Else
@@ -448,6 +448,7 @@ Public Class AttData_Ex_Double
         MyBase.New(clonefrom, newparent)
         mDoubleValue = clonefrom.mDoubleValue
         mImperial = clonefrom.mImperial
+        IsAngular = clonefrom.IsAngular
     End Sub
 
     Friend Overrides Function CloneWithParent(newparent As BrefData) As AttData

@@ -45,7 +45,8 @@ namespace Autodesk.AutoCAD.DatabaseServices
     internal static class DrawingFile
     {
         private const string Format = "CAD host stand-in drawing";
-        private static readonly JsonSerializerSettings settings = new JsonSerializerSettings { ObjectCreationHandling = ObjectCreationHandling.Replace };
+        // Snapshots and copies hold every member, also those that the file leaves out at their default.
+        private static readonly JsonSerializerSettings settings = new JsonSerializerSettings { ObjectCreationHandling = ObjectCreationHandling.Replace, ContractResolver = new EveryMember() };
         private static readonly JsonSerializer serializer = JsonSerializer.Create(settings);
         private static readonly JsonSerializer fileSerializer = JsonSerializer.Create(new JsonSerializerSettings { NullValueHandling = NullValueHandling.Ignore });
 
@@ -131,6 +132,17 @@ namespace Autodesk.AutoCAD.DatabaseServices
                     : obj is PlotSettings ? database.plotSettings
                     : modelSpace?.handle ?? default;
                 (database.Find(owner) ?? throw new InvalidOperationException("eBadDwgHeader: no owner for object " + obj.handle)).Append(obj);
+            }
+        }
+
+        private class EveryMember : Newtonsoft.Json.Serialization.DefaultContractResolver
+        {
+            protected override Newtonsoft.Json.Serialization.JsonProperty CreateProperty(System.Reflection.MemberInfo member, MemberSerialization memberSerialization)
+            {
+                var property = base.CreateProperty(member, memberSerialization);
+                property.DefaultValueHandling = DefaultValueHandling.Include;
+                property.NullValueHandling = NullValueHandling.Include;
+                return property;
             }
         }
     }

@@ -175,6 +175,7 @@ Public Class BrimeBexTests
             copy.attDatas(4).SetValue("Eve", Nothing)
             Assert.Equal(("Ada", "Eve"), (title.attDatas(4).Value, copy.attDatas(4).Value))
             Assert.Same(title, copy.CreateCopy().GetOriginal())
+            Assert.True(DirectCast(Row(dwg, "50").CreateCopy().attDatas(5), AttData_Ex_Double).IsAngular)
 
             Dim leader = DirectCast(Commons2.Handent("52", dwg), MLeader)
             Dim defs = AcadAttributeCommons.AttributeDefinitions(DirectCast(tr.GetObject(leader.BlockContentId, OpenMode.ForRead), BlockTableRecord), tr)
@@ -183,6 +184,7 @@ Public Class BrimeBexTests
                                     atts.Select(Function(a) a.TextString).ToList(), tr, atts.Select(Function(a) a.getTextWithFieldCodes()).ToList())
             Assert.Equal({"REF=R-7"}, Values(leaderRow.attDatas))
             Assert.Equal((True, "Reference", "Layout[Model]"), (leaderRow.isLeader, leaderRow.attDatas(0).prompt, leaderRow.layout))
+            Assert.Equal({True, False}, {"%<\AcVar Filename>%", "{\C1;Red}C-9"}.Select(Function(code) New AttData(defs(0), leaderRow, 1, "", code).hasFields))
         End Using
     End Sub
 

@@ -99,6 +99,16 @@ Public Class SheetTests
     End Sub
 
     <Fact>
+    Sub AnAttSyncLoadLeavesAnOpenDrawingAsItIs()
+        DocumentCollectionExtension.Open(AcApp.DocumentManager, a, False)
+        sheet.ATTSYNC = True
+        Load()
+        sheet.ATTSYNC = False
+        Dim name = Cell(a, "60", "NAME")
+        Assert.Equal(("Cy", "ACME", "Layout[Sheet]"), (CStr(name.Value), CStr(Cell(a, "60", "NUMBER").Value), CStr(name.OwningRow.Cells(2).Value)))
+    End Sub
+
+    <Fact>
     Sub EditedCellsAreAppliedToTheDrawingsAndAFailureStaysPending()
         Load()
         Dim modified As Integer

@@ -242,7 +242,12 @@ Public Class AttData
         Dim newfileDatabase As New Database(False, True)
 
         ' se lee el fichero compatible:
-        newfileDatabase.ReadDwgFile(filePath, FileOpenMode.OpenForReadAndAllShare, False, String.Empty)
+        Try
+            newfileDatabase.ReadDwgFile(filePath, FileOpenMode.OpenForReadAndAllShare, False, String.Empty)
+        Catch
+            newfileDatabase.Dispose()
+            Throw
+        End Try
         ' Every object is read in before the file input is closed, so the returned database does
         ' not hold the file.
         newfileDatabase.CloseInput(True)
@@ -511,11 +516,12 @@ Public Class AttData_Ex_Double
     End Sub
 
     ''' <summary>
-    ''' abref2 must be given here. ChangeApplied runs first so mDoubleValue holds the edited number.
+    ''' abref2 must be given here. mDoubleValue takes the edited number first; ChangeApplied runs
+    ''' once it is written, so a failed write leaves the edit pending and reaches the caller.
     ''' </summary>
     Public Overrides Sub Apply(att2 As AttData, mDwg As AcadDrawing, unlockL As UnlockLayer, Optional abref2 As AcadBlockReference = Nothing)
         Try
-            ChangeApplied()
+            mDoubleValue = Commons4.ValX(Value, False)
             abref2.BlockReference.UpgradeOpen()
             Dim bbasept As Point3d = abref2.BlockReference.Position
             ' The three position tags move the block. Any other tag is written as a dynamic
@@ -533,9 +539,9 @@ Public Class AttData_Ex_Double
                 Case Else
                     abref2.GetDynProp(BrefData.TagFromDynamicProp(tag), mDoubleValue)
             End Select
-
-        Catch
-
+            ChangeApplied()
+        Catch ex As Exception
+            Throw
         End Try
     End Sub
 

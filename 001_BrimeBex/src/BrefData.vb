@@ -217,9 +217,9 @@ Public Class BrefData
         layer = abref.BlockReference.Layer
 
 
+        Me.Load(abref.BlockReference, mTrans)
         ' After the sync, an entry that had fields keeps its value and layer from before the sync.
         If attDatas.Count > 0 OrElse attDatasSynced.Count > 0 Then
-            Me.Load(abref.BlockReference, mTrans)
             For Each adCurr In attDatasSynced
                 For Each ad In attDatas
                     If adCurr.TagFull = ad.TagFull Then

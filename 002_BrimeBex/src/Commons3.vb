@@ -264,9 +264,9 @@ Public Class Commons3
                 Dim layoutOwn As Layout = tran.GetObject(btr.LayoutId, OpenMode.ForRead)
 
                 LayoutManager.Current.CurrentLayout = layoutOwn.LayoutName
-                ' Any CVPORT above 2 is set back to 1 (paper space), so the zoom below targets the
-                ' sheet.
-                If Application.GetSystemVariable(My.Resources.Strings.CVPORT) > 2 Then
+                ' Any CVPORT above 1 (inside a floating viewport) is set back to 1 (paper space), so
+                ' the zoom below targets the sheet.
+                If Application.GetSystemVariable(My.Resources.Strings.CVPORT) > 1 Then
                     Application.SetSystemVariable(My.Resources.Strings.CVPORT, 1)
                 End If
             Else
@@ -408,11 +408,12 @@ Public Class Commons3
         End If
         Dim state As Boolean = vp.Locked
 
-        ' The viewport is left unlocked after the zoom.
+        ' The viewport is unlocked for the zoom and locked again as it was.
         vp.Locked = False
         vp.CustomScale = ScaleWH
         ' The midpoint of the DCS extents becomes the view center.
         vp.ViewCenter = New Point2d((minP.X * 0.5) + (maxP.X * 0.5), (minP.Y * 0.5) + (maxP.Y * 0.5))
+        vp.Locked = state
     End Sub
 
     ''' <summary>

@@ -186,9 +186,9 @@ namespace BrimeBex
                 {
                     var layout = (GE.Layout)tran.GetObject(blockTableRecord.LayoutId, GE.OpenMode.ForRead);
                     GE.LayoutManager.Current.CurrentLayout = layout.LayoutName;
-                    // The system variable is lowered to 1 when it is above 2, before zooming the
-                    // layout.
-                    if (VB.Operators.ConditionalCompareObjectGreater(AcApp.GetSystemVariable(d.g.c()), 2, false))
+                    // The system variable is lowered to 1 (paper space) when it is above 1, inside
+                    // a floating viewport, before zooming the layout.
+                    if (VB.Operators.ConditionalCompareObjectGreater(AcApp.GetSystemVariable(d.g.c()), 1, false))
                     {
                         AcApp.SetSystemVariable(d.g.c(), 1);
                     }
@@ -343,13 +343,14 @@ namespace BrimeBex
                     vp.Width = dWorldWidth * num;
                 }
             }
-            _ = vp.Locked;
-            // The viewport is unlocked before its scale and centre are set; it is left unlocked
-            // afterwards.
+            bool locked = vp.Locked;
+            // The viewport is unlocked before its scale and centre are set, and locked again as
+            // it was afterwards.
             vp.Locked = false;
             vp.CustomScale = num;
             // The view centre is the midpoint of the window in display coordinates.
             vp.ViewCenter = new TG.Point2d(minP.X * 0.5 + maxP.X * 0.5, minP.Y * 0.5 + maxP.Y * 0.5);
+            vp.Locked = locked;
         }
         /// <summary>
         /// Builds the world-to-display matrix from a view direction, target and twist by inverting

@@ -303,14 +303,14 @@ Public MustInherit Class Document0Controls(Of T As Document0)
     Public Overridable Function AskSaveBeforeClose(doc As Document0) As DialogResult
         If doc Is Nothing Then Return DialogResult.OK
         ' With AutoSave, the document is forced to Modified so the save below writes it even when
-        ' unchanged. A named document is saved without a prompt. An unnamed one only gets the
-        ' editor content copied into it, with no dialog.
+        ' unchanged. A named document is saved without a prompt, and a failed save aborts the
+        ' close. An unnamed one only gets the editor content copied into it, with no dialog.
         If AutoSave Then
             doc.Modified = True
         End If
         If AutoSave Then
             If doc.IsNamed Then
-                ClickSave()
+                If ClickSave() = DialogResult.Cancel Then Return DialogResult.Cancel
             Else
                 Try
                     LoadEditorToDocument()

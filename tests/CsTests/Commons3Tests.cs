@@ -137,7 +137,7 @@ namespace CsTests
         {
             var document = Application.DocumentManager.Open(CopyOfDrawing(), false);
             var data = document.Database;
-            Application.SetSystemVariable("CVPORT", 3);
+            Application.SetSystemVariable("CVPORT", 2);
             using (var tran = data.TransactionManager.StartTransaction())
             {
                 var line = Entities(tran, data, "Plan")[3];

@@ -55,6 +55,16 @@ Public Class AppTests
             Invoke(form, {Nothing, New ToolStripItemClickedEventArgs(Field(Of ContextMenuStrip)("cmsImportExport").Items(index))})
     End Sub
 
+    ''' <summary>Imports the first worksheet of the workbook; answers OK to the message box that follows, where one does.</summary>
+    Sub ImportWorkbook(xlsx As String, Optional message As Boolean = False)
+        DocumentTests.AnswerFileDialog(xlsx)
+        DocumentTests.WhenDialogOpens(Of Toolbox.SelectObjectsDialog)(Sub(d)
+                                                                        d.DialogResult = DialogResult.OK
+                                                                        If message Then DocumentTests.AnswerMessageBox(DialogResult.OK)
+                                                                    End Sub)
+        ImportExport(2)
+    End Sub
+
     Function Files() As Toolbox.AutoFileListView
         Return Field(Of Toolbox.AutoFileListView)("fileList")
     End Function
@@ -156,6 +166,14 @@ Public Class AppTests
         Field(Of CheckBox)("chAttSync").Checked = True
         Click("mnuSave")
         Assert.Contains("""ATTSYNC"":true", IO.File.ReadAllText(bae).Replace(" ", ""))
+        ' A session that cannot be saved stays open when a new one is asked for.
+        IO.File.Delete(bae)
+        IO.Directory.CreateDirectory(bae)
+        DocumentTests.AnswerMessageBox(DialogResult.OK)
+        Click("mnuNew")
+        Dim kept = Files().AllFiles(False)
+        IO.Directory.Delete(bae)
+        Assert.Equal({a, b}, kept)
         Assert.True(Field(Of ToolStripMenuItem)("mnuClose").Enabled)
         Click("mnuClose")
         Assert.Empty(Files().AllFiles(False))
@@ -263,13 +281,30 @@ Public Class AppTests
             ws.Cells(2, 6).Value = "A-200"
             pck.Save()
         End Using
-        DocumentTests.AnswerFileDialog(xlsx)
-        DocumentTests.WhenDialogOpens(Of Toolbox.SelectObjectsDialog)(Sub(d) d.DialogResult = DialogResult.OK)
-        ImportExport(2)
+        ImportWorkbook(xlsx)
         Assert.Equal({a}, Files().AllFiles(False))
         Assert.Equal(("A-200", True), (CStr(Cell("40", "NUMBER").Value), form.btnApply.Enabled))
         Click("btnApply")
         Assert.Equal("NUMBER=A-200", OnDisk(a, "40", "NUMBER"))
+
+        ' A workbook of another layout leaves the session as it is.
+        Using pck As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(xlsx))
+            pck.Workbook.Worksheets(1).Cells(1, 1).Value = "Other"
+            pck.Save()
+        End Using
+        ImportWorkbook(xlsx, True)
+        Assert.Equal({a}, Files().AllFiles(False))
+        Assert.EndsWith(StringTable.CachedText116, LogText())
+        ' An empty row under the header is passed over.
+        Using pck As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(xlsx))
+            Dim ws = pck.Workbook.Worksheets(1)
+            ws.Cells(1, 1).Value = StringTable.CachedText113
+            ws.InsertRow(2, 1)
+            ws.Cells(3, 6).Value = "A-300"
+            pck.Save()
+        End Using
+        ImportWorkbook(xlsx)
+        Assert.Equal("A-300", CStr(Cell("40", "NUMBER").Value))
     End Sub
 
     <Fact>

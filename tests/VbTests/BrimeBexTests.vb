@@ -90,6 +90,8 @@ Public Class BrimeBexTests
 
             Dim onSheet = Row(dwg, "60")
             Assert.Equal(("Layout[Sheet]", 1), (onSheet.layout, onSheet.layoutTab))
+            Dim plain = Row(dwg, "53")
+            Assert.Equal(("Layout[Model]", 0), (plain.layout, plain.layoutTab))
         End Using
     End Sub
 
@@ -140,6 +142,11 @@ Public Class BrimeBexTests
             angle.SetValue("45", Nothing)
             tag.SetValue("D-2", Nothing)
             unlock.Unlock(Bref(dwg, "50").BlockReference, tr)
+            ' A width that the block does not allow is not written and stays pending.
+            width.SetValue("1300", Nothing)
+            Assert.Throws(Of ArgumentException)(Sub() width.Apply(width, dwg, unlock, Bref(dwg, "50")))
+            Assert.True(width.IsModified)
+            width.SetValue("1200", Nothing)
             For Each att In {width, angle, tag}
                 att.Apply(att, dwg, unlock, Bref(dwg, "50"))
             Next
@@ -256,8 +263,10 @@ Public Class BrimeBexTests
         Dim doc = Autodesk.AutoCAD.ApplicationServices.DocumentCollectionExtension.Open(Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager, CopyOf("Sheets.dwg"), False)
         Dim db = doc.Database
         Using tr = db.TransactionManager.StartTransaction()
+            ' From inside the first floating viewport the zoom goes back to the sheet.
+            Autodesk.AutoCAD.ApplicationServices.Core.Application.SetSystemVariable("CVPORT", 2)
             Commons3.ZoomWindow(db, tr, New ObjectIdCollection From {Entities(tr, db, "Plan")(3).ObjectId}, 2)
-            Assert.Equal(("Plan", "center (30,15), height 5, width 20"), (LayoutManager.Current.CurrentLayout, View(doc)))
+            Assert.Equal(("Plan", "center (30,15), height 5, width 20", 1), (LayoutManager.Current.CurrentLayout, View(doc), CInt(Autodesk.AutoCAD.ApplicationServices.Core.Application.GetSystemVariable("CVPORT"))))
             Dim door = DirectCast(tr.GetObject(DirectCast(tr.GetObject(db.BlockTableId, OpenMode.ForRead), BlockTable)("Door"), OpenMode.ForRead), BlockTableRecord)
             Assert.Equal("Not available in model space.", Assert.Throws(Of Exception)(Sub() Commons3.ZoomWindow(db, tr, New ObjectIdCollection From {door.Cast(Of ObjectId).First()})).Message)
             Commons3.ZoomWindow(Nothing)

@@ -80,6 +80,13 @@ Public Class DocumentTests
         Assert.Equal("gamma", IO.File.ReadAllText(path))
         host.AutoSave = True
         host.Editor.Text = "delta"
+        ' A save that fails keeps the document open with its changes.
+        IO.File.Delete(path)
+        IO.Directory.CreateDirectory(path)
+        AnswerMessageBox(DialogResult.OK)
+        tsmiClose.PerformClick()
+        Assert.Equal(("delta", 1), (host.Editor.Text, docs.Count))
+        IO.Directory.Delete(path)
         tsmiClose.PerformClick()
         Assert.Equal("delta", IO.File.ReadAllText(path))
         Assert.Equal(0, docs.Count)

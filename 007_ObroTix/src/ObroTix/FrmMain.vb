@@ -920,6 +920,9 @@ Public Class FrmMain
 
                         doEvents(False)
 
+                        ' After import, Apply is enabled whenever any data row exists, since
+                        ' imported values are meant to be written back.
+                        btnApply.Enabled = dgvSpreadsheet.Rows.Count > 1
                     End If
 
                     stream.Close()
@@ -932,14 +935,9 @@ Public Class FrmMain
         End If
 
         dgvAttSheet_Filtered(Nothing, Nothing)
-        ' After import, Apply is enabled whenever any data row exists, since imported values are
-        ' meant to be written back.
-        btnApply.Enabled = dgvSpreadsheet.Rows.Count > 1
     End Sub
 
     Private Sub importWorksheet2Spreadsheet(ws As ExcelWorksheet)
-        ' Resets to a fresh document so imported rows do not merge with what was loaded.
-        mnuNew.PerformClick()
         Dim fnames As List(Of String) = New List(Of String)
         Dim alldata As List(Of List(Of String)) = New List(Of List(Of String))
         Dim hds As List(Of String) = New List(Of String)
@@ -996,8 +994,8 @@ Public Class FrmMain
                     Exit Do
                 End If
 
-                ' Headers are collected only on the pass for row 2.
-                If iRow = 2 Then
+                ' Headers are collected only on the pass for the first data row.
+                If alldata.Count = 0 Then
                     hds.Add(rg.Value.ToString)
                 End If
 
@@ -1024,6 +1022,8 @@ Public Class FrmMain
             End If
         End If
 
+        ' Resets to a fresh document so imported rows do not merge with what was loaded.
+        mnuNew.PerformClick()
         ' With suppressLoad set, adding the drawings does not read them; the rows come from the
         ' worksheet through ImportData instead.
         suppressLoad = True
@@ -1294,8 +1294,8 @@ Public Class FrmMain
             Else
                 MessageBox.Show(StringTable.CachedText122 & pth, defTitle)
             End If
-        Catch
-
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, defTitle)
         End Try
     End Sub
 
@@ -1569,7 +1569,10 @@ Public Class FrmMain
     ''' </summary>
     Private Sub mnuNew_Click(sender As Object, e As EventArgs)
         Try
+            Dim current = docHost.ActiveDocument
             docHost.ClickNew()
+            ' A session that could not be saved stays open, and no new one starts.
+            If docHost.ActiveDocument Is current Then Exit Sub
             docHost.ActiveDocument.SetDataFromJson(BrimeBex.Properties.Settings.Default.DefaultDocBAE)
             ' Only the options carry over into a new document; the drawing list always starts
             ' empty.
@@ -1633,6 +1636,7 @@ Public Class FrmMain
     Private Sub dgvAttSheet_FilteredApplied(sender As Object, e As EventArgs)
         If progressActive Then
             progBar.Hide()
+            progressActive = False
             doEvents(False)
             ' The bar is narrowed again on hide, e.g. 788 - 4 × 4 = 772.
             progBar.Width = cmdCancel.Left - progBar.Left * 4
@@ -1665,6 +1669,7 @@ Public Class FrmMain
     Private Sub auFileBrowser_ProgressingDone(sender As Object, e As EventArgs)
         If progressActive Then
             progBar.Hide()
+            progressActive = False
             doEvents(False)
             cmdCancel.Visible = False
         End If

@@ -1,7 +1,7 @@
 namespace BrimeBex.d
 {
     /// <summary>
-    /// The strings that Commons3 uses; the VB twin (002_BrimeBex/src/Commons3.vb) uses the same
+    /// The strings that Commons3 uses; the VB twin (BrimeBex/Commons3.vb) uses the same
     /// ones at the same places.
     /// </summary>
     internal static class g

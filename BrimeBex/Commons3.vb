@@ -325,8 +325,7 @@ Public Class Commons3
     ''' <remarks>Ideally, extents should not be rotated say Matrix.Identity</remarks>
     Public Shared Sub ZoomWindow(ByVal vp As Viewport, ByVal arExtents As List(Of Extents3d), _
             Optional ByVal BlockRefTransform As Matrix3d? = Nothing, Optional ByVal resizetofit As Boolean = False)
-        ' MinPx, MinPy and MinPz hold the running maximum, not a minimum.
-        Dim MinX, MinY, MinZ, MinPx, MinPy, MinPz As Double
+        Dim MinX, MinY, MinZ, MaxX, MaxY, MaxZ As Double
         Dim MaxP, MinP As Point3d
         Dim initvar As Integer = 0
         Dim Viewportmatrix As Matrix3d = WCS2DCSMatrix(vp.ViewDirection, vp.ViewTarget, vp.TwistAngle)
@@ -347,21 +346,21 @@ Public Class Commons3
                 MinX = MinP.X
                 MinY = MinP.Y
                 MinZ = MinP.Z
-                MinPx = MaxP.X
-                MinPy = MaxP.Y
-                MinPz = MaxP.Z
+                MaxX = MaxP.X
+                MaxY = MaxP.Y
+                MaxZ = MaxP.Z
             Else
                 MinX = Math.Min(MinX, MinP.X)
                 MinY = Math.Min(MinY, MinP.Y)
                 MinZ = Math.Min(MinZ, MinP.Z)
-                MinPx = Math.Max(MinPx, MaxP.X)
-                MinPy = Math.Max(MinPy, MaxP.Y)
-                MinPz = Math.Max(MinPz, MaxP.Z)
+                MaxX = Math.Max(MaxX, MaxP.X)
+                MaxY = Math.Max(MaxY, MaxP.Y)
+                MaxZ = Math.Max(MaxZ, MaxP.Z)
             End If
             initvar += 1
         Next
         MinP = New Point3d(MinX, MinY, MinZ)
-        MaxP = New Point3d(MinPx, MinPy, MinPz)
+        MaxP = New Point3d(MaxX, MaxY, MaxZ)
         ' These points are already in DCS, so UCS2DCS is not called and degenerate extents are not
         ' padded.
         ApplyViewportZoom(vp, MinP, MaxP, resizetofit)

@@ -763,7 +763,7 @@ namespace BrimeBex
                     databaseSummaryInfoBuilder.Title = summaryInfo.Title;
                     var enumerator = data.SummaryInfo.CustomProperties;
                     enumerator.Reset();
-                    bool flag = false;
+                    bool found = false;
                     while (enumerator.MoveNext())
                     {
                         var key = VB.Conversions.ToString(enumerator.Key);
@@ -774,7 +774,7 @@ namespace BrimeBex
                             {
                                 databaseSummaryInfoBuilder.CustomPropertyTable.Add(key, value);
                             }
-                            flag = true;
+                            found = true;
                         }
                         else
                         {
@@ -783,7 +783,7 @@ namespace BrimeBex
                     }
                     // A new property is stored under the upper-cased name, even when value is
                     // null.
-                    if (!flag)
+                    if (!found)
                     {
                         databaseSummaryInfoBuilder.CustomPropertyTable.Add(cName, value);
                     }

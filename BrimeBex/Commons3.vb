@@ -192,9 +192,9 @@ Public Class Commons3
                     Dim oldEnum As System.Collections.IDictionaryEnumerator
                     oldEnum = data.SummaryInfo.CustomProperties
                     oldEnum.Reset()
-                    ' b marks a match. With no match, the property is added under the upper-cased
+                    ' found marks a match. With no match, the property is added under the upper-cased
                     ' name.
-                    Dim b As Boolean = False
+                    Dim found As Boolean = False
                     While oldEnum.MoveNext()
                         Dim key As String = CStr(oldEnum.Key)
                         Dim cvalue As String = CStr(oldEnum.Value)
@@ -204,13 +204,13 @@ Public Class Commons3
                         If key.ToUpper = cName Then
                             'if value=null Then it DELETE all entries named in Cname!
                             If value IsNot Nothing Then summ.CustomPropertyTable.Add(key, value)
-                            b = True
+                            found = True
                         Else
                             summ.CustomPropertyTable.Add(key, cvalue)
                         End If
                     End While
                     'custom prop is not yet defined.
-                    If Not b Then summ.CustomPropertyTable.Add(cName, value)
+                    If Not found Then summ.CustomPropertyTable.Add(cName, value)
                     data.SummaryInfo = summ.ToDatabaseSummaryInfo
                 Catch ex As System.Exception
                 End Try

@@ -604,7 +604,7 @@ namespace BrimeBex
         /// </summary>
         public static List<GE.Viewport> GetLayoutAllViewports(GE.Layout layout, GE.Database data, GE.Transaction tran)
         {
-            bool b_initial = false;
+            bool firstSkipped = false;
             List<GE.Viewport> viewports = new List<GE.Viewport>();
             GE.Viewport viewport;
             try
@@ -614,13 +614,13 @@ namespace BrimeBex
                     viewport = (GE.Viewport)tran.GetObject(objId, GE.OpenMode.ForRead);
                     if (viewport.BlockId == layout.BlockTableRecordId)
                     {
-                        if (b_initial)
+                        if (firstSkipped)
                         {
                             viewports.Add(viewport);
                         }
                         else
                         {
-                            b_initial = true;
+                            firstSkipped = true;
                         }
                     }
                     viewport = null;

@@ -562,7 +562,7 @@ Public Class Commons3
     End Sub
 
     Public Shared Function GetLayoutAllViewports(ByVal layout As AcDbMgd.Layout, ByVal data As Database, ByVal tran As Transaction) As List(Of Viewport)
-        Dim countAnormal As Boolean = False
+        Dim firstSkipped As Boolean = False
         Dim vps As New List(Of Viewport)
         Dim vp As Viewport
         Try
@@ -572,10 +572,10 @@ Public Class Commons3
                 ' error returns whatever was gathered so far.
                 If vp.BlockId = layout.BlockTableRecordId Then
                     'this piece of code is to not count an identical vport twice.
-                    If countAnormal Then
+                    If firstSkipped Then
                         vps.Add(vp)
                     Else
-                        countAnormal = True
+                        firstSkipped = True
                     End If
                 End If
                 vp = Nothing

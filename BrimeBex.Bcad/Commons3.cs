@@ -33,7 +33,6 @@ namespace BrimeBex
             {
                 if (VB.Operators.CompareString(destlayoutname, d.g.a(), false) == 0)
                     destlayoutname = layoutname;
-                bool result2;
                 using (GE.Transaction transaction = sourcedata.TransactionManager.StartTransaction())
                 {
                     var laydict = (GE.DBDictionary)transaction.GetObject(sourcedata.LayoutDictionaryId, GE.OpenMode.ForRead);
@@ -70,8 +69,7 @@ namespace BrimeBex
                             // paper-space name when the layout is added.
                             using (GE.BlockTableRecord blockTableRecord2 = new GE.BlockTableRecord())
                             {
-                                string text = d.g.b();
-                                blockTableRecord2.Name = text;
+                                blockTableRecord2.Name = d.g.b();
                                 tbl.Add(blockTableRecord2);
                                 transaction2.AddNewlyCreatedDBObject(blockTableRecord2, true);
                                 if (sourcedata == destdata)
@@ -112,10 +110,10 @@ namespace BrimeBex
                             }
                             transaction2.Commit();
                         }
-                        result2 = true;
+                        result = true;
                     }
                     else
-                        result2 = false;
+                        result = false;
                     // The source transaction is committed only when it is also the destination; in
                     // the cross-database case it only read.
                     if (sourcedata == destdata)
@@ -123,7 +121,6 @@ namespace BrimeBex
                     else
                         transaction.Abort();
                 }
-                result = result2;
             }
             return result;
         }

@@ -71,8 +71,7 @@ Public Class Commons3
 
                     ''Define the new layout as a block table record
                     Using btr As New BlockTableRecord()
-                        Dim str As String = Computing_How_Hard.Complex_Simple_Steps.get_TmpLayoutBlock
-                        btr.Name = str
+                        btr.Name = Computing_How_Hard.Complex_Simple_Steps.get_TmpLayoutBlock
 
 
                         'Add the new block to the block table

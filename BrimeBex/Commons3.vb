@@ -152,15 +152,12 @@ Public Class Commons3
             If Not s Then Return Nothing
             'Custom Prop allow max 255 char;  This neglects Unused Prop (CEOBA)
             cName = cName.ToUpper
-            Dim sumInfo As DatabaseSummaryInfo
-            Dim d2Enumerator As System.Collections.IDictionaryEnumerator
-            sumInfo = data.SummaryInfo
-            d2Enumerator = sumInfo.CustomProperties
+            Dim enumerator As System.Collections.IDictionaryEnumerator = data.SummaryInfo.CustomProperties
             Dim value, key As String
-            d2Enumerator.Reset()
-            Do While d2Enumerator.MoveNext()
-                key = CStr(d2Enumerator.Key)
-                value = CStr(d2Enumerator.Value)
+            enumerator.Reset()
+            Do While enumerator.MoveNext()
+                key = CStr(enumerator.Key)
+                value = CStr(enumerator.Value)
                 ' Names match case-insensitively, and the first match wins. An unknown name gives
                 ' Nothing.
                 If key.ToUpper = cName Then Return value

@@ -240,9 +240,7 @@ Public Class Commons3
         ' The layout switched to is the one owning the first id only.
         acEnt = tran.GetObject(objIDs(0), OpenMode.ForRead)
         Dim mDwg As AcadDrawing = New AcadDrawing(data, tran)
-        Dim doc As Document
-        Dim AcDoc As Document = mDwg.Document
-        doc = AcDoc
+        Dim doc As Document = mDwg.Document
         If doc Is Nothing Then _
             Throw New System.Exception(My.Resources.Strings.AcDrawingNotTopTransac)
         ' The document is made active before it is locked and its layout is changed.

@@ -399,14 +399,14 @@ Public Class Commons3
             maxWidth = (maxP.X - minP.X)
             If resizetofit Then vp.Width = maxWidth * ScaleWH
         End If
-        Dim state As Boolean = vp.Locked
+        Dim locked As Boolean = vp.Locked
 
         ' The viewport is unlocked for the zoom and locked again as it was.
         vp.Locked = False
         vp.CustomScale = ScaleWH
         ' The midpoint of the DCS extents becomes the view center.
         vp.ViewCenter = New Point2d((minP.X * 0.5) + (maxP.X * 0.5), (minP.Y * 0.5) + (maxP.Y * 0.5))
-        vp.Locked = state
+        vp.Locked = locked
     End Sub
 
     ''' <summary>
@@ -415,14 +415,14 @@ Public Class Commons3
     ''' </summary>
     Public Shared Function WCS2DCSMatrix(ByVal ViewDir As Vector3d, ByVal Target As Point3d, ByVal ViewTwist As Double) As Matrix3d
         'define the plane and twist angle
-        Dim t As Matrix3d = Matrix3d.PlaneToWorld(ViewDir)
+        Dim matrix As Matrix3d = Matrix3d.PlaneToWorld(ViewDir)
         'translate the origin to the target
-        t = Matrix3d.Displacement(Target - Point3d.Origin) * t
+        matrix = Matrix3d.Displacement(Target - Point3d.Origin) * matrix
         'twist the angle
-        t = Matrix3d.Rotation(-ViewTwist, ViewDir, Target) * t
+        matrix = Matrix3d.Rotation(-ViewTwist, ViewDir, Target) * matrix
         'Invert the matrix
-        t = t.Inverse()
-        Return t
+        matrix = matrix.Inverse()
+        Return matrix
     End Function
 
     Private Shared Sub UCS2DCS(ByRef minP As Point3d, ByRef maxP As Point3d, ByVal ViewDir As Vector3d, ByVal Target As Point3d, ByVal ViewTwist As Double, _

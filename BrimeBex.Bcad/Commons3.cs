@@ -314,8 +314,8 @@ namespace BrimeBex
             double dWorldHeight = maxP.Y - minP.Y;
             double dWorldWidth;
             // The scale is viewport paper height over model height; for a viewport 100 high
-            // showing a model height of 400, num is 0.25.
-            double num = vp.Height / dWorldHeight;
+            // showing a model height of 400, scaleWH is 0.25.
+            double scaleWH = vp.Height / dWorldHeight;
             // This gives the model width that the viewport would show at the height-based scale;
             // if the content is wider, width decides the scale instead.
             dWorldWidth = dWorldHeight / vp.Height * vp.Width;
@@ -324,10 +324,10 @@ namespace BrimeBex
             if (dWorldWidth < maxP.X - minP.X)
             {
                 dWorldWidth = maxP.X - minP.X;
-                num = vp.Width / dWorldWidth;
+                scaleWH = vp.Width / dWorldWidth;
                 if (resizetofit)
                 {
-                    vp.Height = dWorldHeight * num;
+                    vp.Height = dWorldHeight * scaleWH;
                 }
             }
             else
@@ -337,14 +337,14 @@ namespace BrimeBex
                 dWorldWidth = maxP.X - minP.X;
                 if (resizetofit)
                 {
-                    vp.Width = dWorldWidth * num;
+                    vp.Width = dWorldWidth * scaleWH;
                 }
             }
             bool locked = vp.Locked;
             // The viewport is unlocked before its scale and centre are set, and locked again as
             // it was afterwards.
             vp.Locked = false;
-            vp.CustomScale = num;
+            vp.CustomScale = scaleWH;
             // The view centre is the midpoint of the window in display coordinates.
             vp.ViewCenter = new TG.Point2d(minP.X * 0.5 + maxP.X * 0.5, minP.Y * 0.5 + maxP.Y * 0.5);
             vp.Locked = locked;
@@ -495,10 +495,10 @@ namespace BrimeBex
         {
             ConvertToViewExtents(ref minP, ref maxP, vp.ViewDirection, vp.Target, vp.ViewTwist);
             vp.UpgradeOpen();
-            double num = maxP.Y - minP.Y;
-            double num2 = maxP.X - minP.X;
-            vp.Height = num;
-            vp.Width = num2;
+            double height = maxP.Y - minP.Y;
+            double width = maxP.X - minP.X;
+            vp.Height = height;
+            vp.Width = width;
             vp.CenterPoint = new TG.Point2d(minP.X * 0.5 + maxP.X * 0.5, minP.Y * 0.5 + maxP.Y * 0.5);
         }
         /// <summary>

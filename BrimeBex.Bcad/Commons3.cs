@@ -639,10 +639,10 @@ namespace BrimeBex
         {
             int num = default;
             GE.Viewport viewport;
-            var obj = (GE.DBDictionary)tran.GetObject(data.LayoutDictionaryId, GE.OpenMode.ForRead);
+            var layoutDict = (GE.DBDictionary)tran.GetObject(data.LayoutDictionaryId, GE.OpenMode.ForRead);
             try
             {
-                var layout = (GE.Layout)tran.GetObject(obj.GetAt(layoutname), GE.OpenMode.ForRead);
+                var layout = (GE.Layout)tran.GetObject(layoutDict.GetAt(layoutname), GE.OpenMode.ForRead);
                 try
                 {
                     foreach (GE.ObjectId objId in data.GetViewports(true))

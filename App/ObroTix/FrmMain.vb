@@ -59,8 +59,7 @@ Public Class FrmMain
 
 
     Friend Sub UpdateTitle()
-        Dim navigator As BatchAttEditDocument = docHost.mDocument0s.ActiveDocument
-        Me.Text = StringTable.CachedText75 & navigator.FilePath
+        Me.Text = StringTable.CachedText75 & docHost.mDocument0s.ActiveDocument.FilePath
 
     End Sub
 
@@ -115,9 +114,8 @@ Public Class FrmMain
     Friend Sub SaveDocumentSettings(Optional ByVal doc As BatchAttEditDocument = Nothing)
 
         doc.Data.DrawingPaths = fileList.AllFiles(False)
-        Dim ColumnWidthsList As List(Of String) = Nothing
 
-        doc.Data.ColumnWidths = dgvAttSheet.CurrentColWidths(ColumnWidthsList)
+        doc.Data.ColumnWidths = dgvAttSheet.CurrentColWidths(Nothing)
         doc.Data.QuickScan = chQuickScan.Checked
         doc.Data.MLeader = chMLeader.Checked
         doc.Data.ATTSYNC = chAttSync.Checked
@@ -190,8 +188,8 @@ Public Class FrmMain
 
         dgvAttSheet = New dgvAttributesSpreadsheet(dgvSpreadsheet, progBar, cmdCancel)
 
-        AddHandler DirectCast(dgvAttSheet, datagridSpreadsheet).Modified, AddressOf dgvAttSheet_Modified
-        AddHandler DirectCast(dgvAttSheet, datagridSpreadsheet).Filtered, AddressOf dgvAttSheet_Filtered
+        AddHandler dgvAttSheet.Modified, AddressOf dgvAttSheet_Modified
+        AddHandler dgvAttSheet.Filtered, AddressOf dgvAttSheet_Filtered
         AddHandler dgvAttSheet.Log, AddressOf dgvAttSheet_Log
         AddHandler dgvAttSheet.LogSumOnDrawing, AddressOf listViewItem_Log
 
@@ -228,9 +226,8 @@ Public Class FrmMain
     End Sub
 
     Private Sub auProgressDgvSpreadsheet_ProgressDataGridView()
-        Dim x As datagridSpreadsheet = dgvAttSheet
-        AddHandler x.RunFilterProgressing, AddressOf dgvAttSheet_ProgressDatagridSpreadsheet
-        AddHandler x.Filtered, AddressOf dgvAttSheet_FilteredApplied
+        AddHandler dgvAttSheet.RunFilterProgressing, AddressOf dgvAttSheet_ProgressDatagridSpreadsheet
+        AddHandler dgvAttSheet.Filtered, AddressOf dgvAttSheet_FilteredApplied
     End Sub
 
     Private Sub auFileBrowserProgressing()
@@ -299,20 +296,17 @@ Public Class FrmMain
 
 
     Private Sub dgvAttSheet_Log(ByVal s As String, Optional ByVal as_error As Boolean = False)
-        Dim q As String = Environment.NewLine
-        tbLog.AppendText(q & s)
+        tbLog.AppendText(Environment.NewLine & s)
     End Sub
 
     Private Sub listViewItem_Log(files As String, log As String)
         With fileList.ListViewItem(files)
 
-            Dim col As ListViewItem.ListViewSubItem = Nothing
             ' The status is column 1; the subitem is created when missing.
             If .SubItems.Count < 2 Then
                 .SubItems.Add(StringTable.CachedText2)
             End If
-            col = .SubItems(1)
-            col.Text = log
+            .SubItems(1).Text = log
         End With
     End Sub
 
@@ -541,8 +535,7 @@ Public Class FrmMain
 
         If dgvAttSheet Is Nothing Then Exit Sub
         If dgvAttSheet.IsModified() Then
-            Dim msg As Windows.Forms.DialogResult = MessageBox.Show(StringTable.CachedText89, defTitle, MessageBoxButtons.OKCancel)
-            If msg = Windows.Forms.DialogResult.Cancel Then
+            If MessageBox.Show(StringTable.CachedText89, defTitle, MessageBoxButtons.OKCancel) = Windows.Forms.DialogResult.Cancel Then
                 e.Cancel = True
                 Exit Sub
             End If
@@ -565,8 +558,7 @@ Public Class FrmMain
     Private Sub dgvSpreadsheet_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs)
         Dim paths As List(Of String) = dgvAttSheet.SelectedDwgPaths()
         For Each lvi As ListViewItem In lvDrawing.Items
-            Dim f As String = fileList.GetFile(lvi.Index, False)
-            lvi.Selected = paths.Contains(f)
+            lvi.Selected = paths.Contains(fileList.GetFile(lvi.Index, False))
         Next
     End Sub
 
@@ -846,15 +838,13 @@ Public Class FrmMain
         ' The autofilter covers the header and every written row, e.g. 3 rows over 6 columns gives
         ' A1:F4.
         lastRow = row_sp - 1
-        Dim ra As ExcelRange = ws.Cells(1, 1, lastRow, lastcol)
-        ra.AutoFilter = True
+        ws.Cells(1, 1, lastRow, lastcol).AutoFilter = True
 
 
         ' Writes the file, then opens it by starting CachedText105. Any failure in either step is
         ' rethrown with only the output path, so callers show this text, not the underlying error.
         Try
-            Dim bin() As Byte = pck.GetAsByteArray()
-            IO.File.WriteAllBytes(outputfile, bin)
+            IO.File.WriteAllBytes(outputfile, pck.GetAsByteArray())
             Dim str As ProcessStartInfo = New ProcessStartInfo
             str.FileName = StringTable.CachedText105
             str.Arguments = StringTable.CachedText106 & outputfile & StringTable.CachedText107
@@ -911,8 +901,7 @@ Public Class FrmMain
                     s.ShowDialog()
 
                     If s.DialogResult = DialogResult.OK Then
-                        Dim s1 As String = DirectCast(s.SelectItem, String)
-                        ws = ed.Workbook.Worksheets(s1)
+                        ws = ed.Workbook.Worksheets(DirectCast(s.SelectItem, String))
 
                         doEvents(True)
 
@@ -1049,7 +1038,6 @@ Public Class FrmMain
         Do
             Dim rg As ExcelRange = ws.Cells(1, iCol)
             If rg.Value Is Nothing OrElse rg.Value.ToString = StringTable.CachedText2 Then
-                iCol = 0
                 Return 0
             End If
 
@@ -1486,7 +1474,6 @@ Public Class FrmMain
     Private Sub cmdCloneRows_Click(sender As Object, e As EventArgs)
         If dgvSpreadsheet.SelectedCells Is Nothing Then Exit Sub
         If dgvSpreadsheet.SelectedCells.Count = 0 Then Exit Sub
-        Dim row As DataGridViewRow = dgvSpreadsheet.SelectedCells(0).OwningRow
         dgvAttSheet.CloneSelectedRows()
     End Sub
 

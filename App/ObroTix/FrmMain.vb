@@ -197,7 +197,7 @@ Public Class FrmMain
 
         fileList = New AutoFileListView(lvDrawing, cmsFileList, cmdAdd, cmdRemove, cmdReload, cmdOpen, Nothing, Nothing)
 
-        AddHandler fileList.FileChanged, AddressOf ShowAttInExcel
+        AddHandler fileList.FileChanged, AddressOf fileList_FileChanged
 
         fileList.fileBrowserTitle = StringTable.CachedText79
         fileList.fileExtensionFilter = StringTable.CachedText80
@@ -311,7 +311,7 @@ Public Class FrmMain
     End Sub
 
 
-    Private Sub ShowAttInExcel(ByVal doc_paths As List(Of String), ByVal removed As Boolean, Optional ByVal reload As Boolean = False, Optional ByVal NewDoc As Boolean = False)
+    Private Sub fileList_FileChanged(ByVal doc_paths As List(Of String), ByVal removed As Boolean, Optional ByVal reload As Boolean = False, Optional ByVal NewDoc As Boolean = False)
 
         If suppressLoad Then Exit Sub
 
@@ -387,27 +387,27 @@ Public Class FrmMain
         ' An empty filter is replaced by CachedText83 before loading.
         If bref = StringTable.CachedText2 Then bref = StringTable.CachedText83
 
-        doEvents(True)
+        SetBusy(True)
 
         dgvAttSheet.Load(bref, doc_paths, True, False, chQuickScan.Checked, chMLeader.Checked, chMLeader.Text = StringTable.CachedText76, reload)
 
-        doEvents(False)
+        SetBusy(False)
 
         ' The per-drawing summary is skipped when loading was canceled or the filter is empty or
         ' CachedText83.
         If Not dgvAttributesSpreadsheet.Canceled AndAlso dgvAttSheet.WildCards <> StringTable.CachedText2 AndAlso dgvAttSheet.WildCards <> StringTable.CachedText83 Then
-            dgvAttSheet_LogSumOnDrawing()
+            LogBlockNames()
         End If
         ' Canceled is shared state; it is reset so the next load does not look canceled.
         dgvAttributesSpreadsheet.Canceled = False
     End Sub
 
     ''' <summary>
-    ''' Despite the name, this does not pump messages. True hides the bottom buttons and suspends
+    ''' This does not pump messages. True hides the bottom buttons and suspends
     ''' layout for a long operation; False restores them and recomputes Apply and the
     ''' filter-dependent states. Calls must be paired.
     ''' </summary>
-    Private Sub doEvents(ByVal init As Boolean)
+    Private Sub SetBusy(ByVal busy As Boolean)
 
         Dim cems As List(Of Control) = New List(Of Control) From {cmdZoomTo, cmdSelectOnScreen, cmdFitColumns, btnApply, lbFilterStatus, cmdClose, cmdCloneRows}
 
@@ -416,10 +416,10 @@ Public Class FrmMain
         If Not isActivated Then cems.Add(cmdActivate)
 
         For Each c As Control In cems
-            c.Visible = Not init
+            c.Visible = Not busy
         Next
 
-        If init Then
+        If busy Then
             dgvSpreadsheet.SuspendLayout()
             cmdClose.SuspendLayout()
         Else
@@ -446,20 +446,20 @@ Public Class FrmMain
             Exit Sub
         End If
 
-        doEvents(True)
+        SetBusy(True)
 
         ' The warning shows only when the document does not allow editing on locked layers.
         dgvAttSheet.ShowLockedLayersWarning = Not docHost.ActiveDocument.Data.EditLockedLayers
 
         Dim done As Boolean = dgvAttSheet.Apply(FixBlocks)
 
-        doEvents(False)
+        SetBusy(False)
 
         ' Apply stays enabled when Apply returns False, so the user can retry.
         btnApply.Enabled = Not done
     End Sub
 
-    Private Sub dgvAttSheet_LogSumOnDrawing()
+    Private Sub LogBlockNames()
 
         Dim names As List(Of String) = dgvAttSheet.BlockNames(False)
 
@@ -502,7 +502,7 @@ Public Class FrmMain
             Dim df As List(Of String) = fileList.AllFiles(False)
 
             If df.Count > 0 Then
-                ShowAttInExcel(df, False)
+                fileList_FileChanged(df, False)
             End If
         End If
     End Sub
@@ -596,7 +596,7 @@ Public Class FrmMain
     Private Sub ExportAttributes2Csv()
 
         Dim sfd As New SaveFileDialog()
-        SetSaveDialogFilter(sfd, StringTable.CachedText92)
+        SetSaveDialogPath(sfd, StringTable.CachedText92)
 
         dgvAttSheet.Export2CSV(StringTable.CachedText2, StringTable.CachedText93, True, StringTable.CachedText2, StringTable.CachedText2, sfd)
 
@@ -607,7 +607,7 @@ Public Class FrmMain
     ''' export default setting, then the first visible row's drawing folder and name, then
     ''' SaveFolderPath.
     ''' </summary>
-    Private Sub SetSaveDialogFilter(ByVal sfd As SaveFileDialog, ByVal ext As String)
+    Private Sub SetSaveDialogPath(ByVal sfd As SaveFileDialog, ByVal ext As String)
 
         If BrimeBex.Properties.Settings.Default.ExportDefault Then
             Try
@@ -690,7 +690,7 @@ Public Class FrmMain
             .FilterIndex = 0,
             .Title = StringTable.CachedText96}
 
-        SetSaveDialogFilter(sfd, StringTable.CachedText97)
+        SetSaveDialogPath(sfd, StringTable.CachedText97)
 
         sfd.RestoreDirectory = False
         sfd.CheckFileExists = False
@@ -903,11 +903,11 @@ Public Class FrmMain
                     If s.DialogResult = DialogResult.OK Then
                         ws = ed.Workbook.Worksheets(DirectCast(s.SelectItem, String))
 
-                        doEvents(True)
+                        SetBusy(True)
 
                         importWorksheet2Spreadsheet(ws)
 
-                        doEvents(False)
+                        SetBusy(False)
 
                         ' After import, Apply is enabled whenever any data row exists, since
                         ' imported values are meant to be written back.
@@ -1065,10 +1065,10 @@ Public Class FrmMain
     ''' Each narrower width band collapses one more button to icon-only, starting with CloneRows.
     ''' The buttons are then chained leftwards from btnApply.
     ''' </summary>
-    Private Sub secondButtons()
+    Private Sub ArrangeBottomButtons()
 
         If Me.Width > 1600 Then
-            updateButtons(cmdSelectOnScreen, show2ndButton:=False)
+            updateButtons(cmdSelectOnScreen, iconOnly:=False)
             updateButtons(cmdZoomTo, False)
             updateButtons(cmdFitColumns, False)
             updateButtons(cmdCloneRows, False)
@@ -1107,9 +1107,9 @@ Public Class FrmMain
     ''' A collapsed button keeps its caption in Tag. Text is saved only when non-empty, so
     ''' collapsing twice does not overwrite Tag with the blank.
     ''' </summary>
-    Private Sub updateButtons(ByVal btn As Button, ByVal show2ndButton As Boolean)
+    Private Sub updateButtons(ByVal btn As Button, ByVal iconOnly As Boolean)
 
-        If show2ndButton Then
+        If iconOnly Then
             If btn.Text <> StringTable.CachedText2 Then
                 btn.Tag = btn.Text
             End If
@@ -1142,7 +1142,7 @@ Public Class FrmMain
             pnlLog.Height = CInt(Fix(pnlLeft.Height * 0.7))
         End If
 
-        secondButtons()
+        ArrangeBottomButtons()
 
         pnlDgvContainer.Dock = DockStyle.Fill
         dgvSpreadsheet.Dock = DockStyle.Fill
@@ -1165,9 +1165,9 @@ Public Class FrmMain
 
         ' Only checking reloads; unchecking leaves the loaded rows.
         If chMLeader.Checked AndAlso Not dgvAttSheet Is Nothing Then
-            doEvents(True)
+            SetBusy(True)
             dgvAttSheet.Reload(chQuickScan.Checked, chMLeader.Checked, chMLeader.Text = StringTable.CachedText76)
-            doEvents(False)
+            SetBusy(False)
         End If
 
     End Sub
@@ -1177,9 +1177,9 @@ Public Class FrmMain
     End Sub
 
     Private Sub cbAttSYNC_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        doEvents(True)
+        SetBusy(True)
         dgvAttSheet.ATTSYNC = chAttSync.Checked
-        doEvents(False)
+        SetBusy(False)
     End Sub
 
     Private Sub btnCheckOption_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -1240,7 +1240,7 @@ Public Class FrmMain
             dgvAttributesSpreadsheet.Imperial = docHost.ActiveDocument.Data.LengthInImperial
             dgvAttributesSpreadsheet.Precision = docHost.ActiveDocument.Data.LengthPrecision.ToString(StringTable.CachedText120)
 
-            doEvents(True)
+            SetBusy(True)
 
             ' Errors from UpdateEditOptions are ignored so the bottom buttons are always restored.
             Try
@@ -1248,7 +1248,7 @@ Public Class FrmMain
             Catch
             End Try
 
-            doEvents(False)
+            SetBusy(False)
 
         End If
 
@@ -1359,9 +1359,9 @@ Public Class FrmMain
             cmdBlockNameFilter.Text = StringTable.CachedText2
             fileList.Add(fileName)
             suppressLoad = False
-            doEvents(True)
+            SetBusy(True)
             dgvAttSheet.LoadSelection(ss)
-            doEvents(False)
+            SetBusy(False)
             Exit Sub
         End If
 
@@ -1600,7 +1600,7 @@ Public Class FrmMain
 
     Private Sub dgvAttSheet_ProgressDatagridSpreadsheet(sender As Object, e As EventArgs)
         If Not progBar.Visible Then
-            doEvents(True)
+            SetBusy(True)
             ' The maximum excludes the filter row. The first tick sets up the bar, later ticks
             ' only advance it.
             progBar.Maximum = dgvSpreadsheet.Rows.Count - 1
@@ -1624,7 +1624,7 @@ Public Class FrmMain
         If progressActive Then
             progBar.Hide()
             progressActive = False
-            doEvents(False)
+            SetBusy(False)
             ' The bar is narrowed again on hide, e.g. 788 - 4 × 4 = 772.
             progBar.Width = cmdCancel.Left - progBar.Left * 4
         End If
@@ -1634,7 +1634,7 @@ Public Class FrmMain
         ' The bar appears only after more than 5 folders are found. Its maximum follows the
         ' running count, never below 5.
         If Not progBar.Visible AndAlso fileList.ProgressingFolderFound > 5 Then
-            doEvents(True)
+            SetBusy(True)
             progBar.Maximum = fileList.ProgressingFolderFound
             progBar.Value = 0
             progBar.Show()
@@ -1657,7 +1657,7 @@ Public Class FrmMain
         If progressActive Then
             progBar.Hide()
             progressActive = False
-            doEvents(False)
+            SetBusy(False)
             cmdCancel.Visible = False
         End If
     End Sub

@@ -182,7 +182,7 @@ Partial Class FrmMain
         Me.cmdOptions.TabIndex = 11
         Me.cmdOptions.Text = StringTable.CachedText126
         Me.cmdOptions.UseVisualStyleBackColor = False
-        AddHandler Me.cmdOptions.Click, AddressOf btnCheckOption_Click
+        AddHandler Me.cmdOptions.Click, AddressOf cmdOptions_Click
         '
         'chMLeader
         '
@@ -198,7 +198,7 @@ Partial Class FrmMain
         Me.chMLeader.Text = StringTable.CachedText77
         Me.toolTipMain.SetToolTip(Me.chMLeader, StringTable.CachedText127)
         Me.chMLeader.UseVisualStyleBackColor = True
-        AddHandler Me.chMLeader.CheckedChanged, AddressOf cbAllDrawing2Layouts_CheckedChanged
+        AddHandler Me.chMLeader.CheckedChanged, AddressOf chMLeader_CheckedChanged
         '
         'chQuickScan
         '
@@ -214,7 +214,7 @@ Partial Class FrmMain
         Me.chQuickScan.Text = StringTable.CachedText128
         Me.toolTipMain.SetToolTip(Me.chQuickScan, StringTable.CachedText129)
         Me.chQuickScan.UseVisualStyleBackColor = True
-        AddHandler Me.chQuickScan.CheckedChanged, AddressOf rbtnQuickScan_CheckedChanged
+        AddHandler Me.chQuickScan.CheckedChanged, AddressOf chQuickScan_CheckedChanged
         '
         'chAttSync
         '
@@ -243,7 +243,7 @@ Partial Class FrmMain
         Me.cmdAddMenu.Text = StringTable.CachedText133
         Me.toolTipMain.SetToolTip(Me.cmdAddMenu, StringTable.CachedText134)
         Me.cmdAddMenu.UseVisualStyleBackColor = False
-        AddHandler Me.cmdAddMenu.Click, AddressOf btnAdd_Click
+        AddHandler Me.cmdAddMenu.Click, AddressOf cmdAddMenu_Click
         '
         'tbLog
         '
@@ -403,7 +403,7 @@ Partial Class FrmMain
         Me.cmdClose.TabIndex = 0
         Me.cmdClose.Text = StringTable.CachedText166
         Me.cmdClose.UseVisualStyleBackColor = False
-        AddHandler Me.cmdClose.Click, AddressOf btnDONE_Click
+        AddHandler Me.cmdClose.Click, AddressOf cmdClose_Click
         '
         'cmdCloneRows
         '

@@ -432,7 +432,7 @@ Public Class FrmMain
     End Sub
 
 
-    Private Sub btnDONE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Me.Close()
     End Sub
 
@@ -523,7 +523,7 @@ Public Class FrmMain
         End If
     End Sub
 
-    Private Sub btnAdd_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub cmdAddMenu_Click(ByVal sender As Object, ByVal e As EventArgs)
         cmsFileList.Show(cmdAddMenu, New Point(2, cmdAddMenu.Height))
     End Sub
 
@@ -1161,7 +1161,7 @@ Public Class FrmMain
         ctrl2.Left = ctrl1.Left + 24 + ctrl1.Width
     End Sub
 
-    Private Sub cbAllDrawing2Layouts_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chMLeader_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         ' Only checking reloads; unchecking leaves the loaded rows.
         If chMLeader.Checked AndAlso Not dgvAttSheet Is Nothing Then
@@ -1173,7 +1173,7 @@ Public Class FrmMain
     End Sub
 
 
-    Private Sub rbtnQuickScan_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chQuickScan_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
     End Sub
 
     Private Sub cbAttSYNC_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -1182,7 +1182,7 @@ Public Class FrmMain
         SetBusy(False)
     End Sub
 
-    Private Sub btnCheckOption_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdOptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         Dim opt As New frmScanOptions
         opt.chQuickScan.Checked = chQuickScan.Checked

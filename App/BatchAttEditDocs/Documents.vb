@@ -34,9 +34,9 @@ Friend Class BatchAttEditDocument
     ''' Any parse error or null result replaces Data with default settings, so Data is never left
     ''' Nothing and the previous settings are lost.
     ''' </summary>
-    Public Sub SetDataFromJson(JASON_STRING As String)
+    Public Sub SetDataFromJson(json As String)
         Try
-            Data = _lorrefenAppForm.Json.JsonSerialize_New(GetType(DocBAE_Data), Nothing, JASON_STRING)
+            Data = _lorrefenAppForm.Json.JsonSerialize_New(GetType(DocBAE_Data), Nothing, json)
             If Data Is Nothing Then
                 Data = New DocBAE_Data()
             End If

@@ -19,9 +19,9 @@ Public Class FrmMain
     Friend Class DocumentHost
         Inherits _lorrefenAppForm.Document0Controls(Of BatchAttEditDocument)
         Public ReadOnly Owner As FrmMain
-        Sub New(ByVal mDocument0s As BatchAttEditDocuments, ByVal X As FrmMain)
+        Sub New(ByVal mDocument0s As BatchAttEditDocuments, ByVal form As FrmMain)
             MyBase.New(mDocument0s, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing)
-            Me.Owner = X
+            Me.Owner = form
         End Sub
         ''' <summary>
         ''' Reads the active document, not doc; a caller cannot load a different one.
@@ -299,8 +299,8 @@ Public Class FrmMain
         tbLog.AppendText(Environment.NewLine & s)
     End Sub
 
-    Private Sub listViewItem_Log(files As String, log As String)
-        With fileList.ListViewItem(files)
+    Private Sub listViewItem_Log(path As String, log As String)
+        With fileList.ListViewItem(path)
 
             ' The status is column 1; the subitem is created when missing.
             If .SubItems.Count < 2 Then
@@ -351,13 +351,13 @@ Public Class FrmMain
 
         ' -1 means no selection to restore. SelectedCells(0) throws when nothing is selected,
         ' which the Try absorbs.
-        Dim sco As Integer = -1
-        Dim sci As Integer = -1
+        Dim selectedRow As Integer = -1
+        Dim selectedCol As Integer = -1
 
         If reload Then
             Try
-                sco = dgvSpreadsheet.SelectedCells(0).RowIndex
-                sci = dgvSpreadsheet.SelectedCells(0).ColumnIndex
+                selectedRow = dgvSpreadsheet.SelectedCells(0).RowIndex
+                selectedCol = dgvSpreadsheet.SelectedCells(0).ColumnIndex
             Catch
             End Try
         End If
@@ -367,10 +367,10 @@ Public Class FrmMain
 
         ' Restores by index, not by block, so after a reload that reorders rows another cell may
         ' be selected. Row and column 0 are never restored.
-        If reload AndAlso sco > 0 AndAlso sci > 0 Then
+        If reload AndAlso selectedRow > 0 AndAlso selectedCol > 0 Then
             dgvSpreadsheet.ClearSelection()
             Try
-                dgvSpreadsheet.Rows(sco).Cells(sci).Selected = True
+                dgvSpreadsheet.Rows(selectedRow).Cells(selectedCol).Selected = True
             Catch
             End Try
         End If
@@ -382,14 +382,14 @@ Public Class FrmMain
 
         tbLog.Text = StringTable.CachedText2
 
-        Dim bref As String = cmdBlockNameFilter.Text
+        Dim wildcards As String = cmdBlockNameFilter.Text
 
         ' An empty filter is replaced by CachedText83 before loading.
-        If bref = StringTable.CachedText2 Then bref = StringTable.CachedText83
+        If wildcards = StringTable.CachedText2 Then wildcards = StringTable.CachedText83
 
         SetBusy(True)
 
-        dgvAttSheet.Load(bref, doc_paths, True, False, chQuickScan.Checked, chMLeader.Checked, chMLeader.Text = StringTable.CachedText76, reload)
+        dgvAttSheet.Load(wildcards, doc_paths, True, False, chQuickScan.Checked, chMLeader.Checked, chMLeader.Text = StringTable.CachedText76, reload)
 
         SetBusy(False)
 
@@ -409,13 +409,13 @@ Public Class FrmMain
     ''' </summary>
     Private Sub SetBusy(ByVal busy As Boolean)
 
-        Dim cems As List(Of Control) = New List(Of Control) From {cmdZoomTo, cmdSelectOnScreen, cmdFitColumns, btnApply, lbFilterStatus, cmdClose, cmdCloneRows}
+        Dim bottomControls As List(Of Control) = New List(Of Control) From {cmdZoomTo, cmdSelectOnScreen, cmdFitColumns, btnApply, lbFilterStatus, cmdClose, cmdCloneRows}
 
         ' cmdActivate is only toggled while unactivated, so it stays hidden once activation
         ' succeeds.
-        If Not isActivated Then cems.Add(cmdActivate)
+        If Not isActivated Then bottomControls.Add(cmdActivate)
 
-        For Each c As Control In cems
+        For Each c As Control In bottomControls
             c.Visible = Not busy
         Next
 
@@ -575,10 +575,10 @@ Public Class FrmMain
             Exit Sub
         End If
 
-        Dim s, f As Integer
+        Dim selected, all As Integer
 
-        dgvAttSheet.FilterStatus(s, f)
-        If s = 0 Then
+        dgvAttSheet.FilterStatus(selected, all)
+        If selected = 0 Then
             MessageBox.Show(StringTable.CachedText90, defTitle)
             tbLog.AppendText(Environment.NewLine & StringTable.CachedText91)
             Exit Sub
@@ -845,11 +845,11 @@ Public Class FrmMain
         ' rethrown with only the output path, so callers show this text, not the underlying error.
         Try
             IO.File.WriteAllBytes(outputfile, pck.GetAsByteArray())
-            Dim str As ProcessStartInfo = New ProcessStartInfo
-            str.FileName = StringTable.CachedText105
-            str.Arguments = StringTable.CachedText106 & outputfile & StringTable.CachedText107
+            Dim startInfo As ProcessStartInfo = New ProcessStartInfo
+            startInfo.FileName = StringTable.CachedText105
+            startInfo.Arguments = StringTable.CachedText106 & outputfile & StringTable.CachedText107
 
-            System.Diagnostics.Process.Start(str)
+            System.Diagnostics.Process.Start(startInfo)
             Return True
         Catch
             Throw New Exception(StringTable.CachedText108 & Environment.NewLine & outputfile)
@@ -1149,16 +1149,16 @@ Public Class FrmMain
 
     End Sub
 
-    Private Sub FloatControlsRight(ByVal ctrl1 As Control, ByVal ctrl2 As Control)
-        ctrl2.Top = ctrl1.Top
-        ' Places ctrl2 12 px left of ctrl1, e.g. Left 611 and width 190 give 409.
-        ctrl2.Left = ctrl1.Left - 12 - ctrl2.Width
+    Private Sub FloatControlsRight(ByVal fixedCtrl As Control, ByVal movedCtrl As Control)
+        movedCtrl.Top = fixedCtrl.Top
+        ' Places movedCtrl 12 px left of fixedCtrl, e.g. Left 611 and width 190 give 409.
+        movedCtrl.Left = fixedCtrl.Left - 12 - movedCtrl.Width
     End Sub
 
-    Private Sub FloatControlsLeft(ByVal ctrl1 As Control, ByVal ctrl2 As Control)
-        ctrl2.Top = ctrl1.Top
-        ' Places ctrl2 24 px right of ctrl1.
-        ctrl2.Left = ctrl1.Left + 24 + ctrl1.Width
+    Private Sub FloatControlsLeft(ByVal fixedCtrl As Control, ByVal movedCtrl As Control)
+        movedCtrl.Top = fixedCtrl.Top
+        ' Places movedCtrl 24 px right of fixedCtrl.
+        movedCtrl.Left = fixedCtrl.Left + 24 + fixedCtrl.Width
     End Sub
 
     Private Sub chMLeader_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)

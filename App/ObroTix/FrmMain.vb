@@ -220,17 +220,17 @@ Public Class FrmMain
         Me.ResumeLayout()
         Form1_Resize(Me, Nothing)
 
-        auProgressDgvSpreadsheet_ProgressDataGridView()
-        auFileBrowserProgressing()
+        WireSheetProgressEvents()
+        WireFileListProgressEvents()
 
     End Sub
 
-    Private Sub auProgressDgvSpreadsheet_ProgressDataGridView()
+    Private Sub WireSheetProgressEvents()
         AddHandler dgvAttSheet.RunFilterProgressing, AddressOf dgvAttSheet_ProgressDatagridSpreadsheet
         AddHandler dgvAttSheet.Filtered, AddressOf dgvAttSheet_FilteredApplied
     End Sub
 
-    Private Sub auFileBrowserProgressing()
+    Private Sub WireFileListProgressEvents()
         AddHandler fileList.Progressing, AddressOf auFileBrowser_Progressing
         AddHandler fileList.ProgressingDone, AddressOf auFileBrowser_ProgressingDone
     End Sub

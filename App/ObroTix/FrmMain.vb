@@ -19,9 +19,9 @@ Public Class FrmMain
     Friend Class DocumentHost
         Inherits _lorrefenAppForm.Document0Controls(Of BatchAttEditDocument)
         Public ReadOnly Owner As FrmMain
-        Sub New(ByVal mDocument0s As BatchAttEditDocuments, ByVal X As FrmMain)
+        Sub New(ByVal mDocument0s As BatchAttEditDocuments, ByVal form As FrmMain)
             MyBase.New(mDocument0s, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing)
-            Me.Owner = X
+            Me.Owner = form
         End Sub
         ''' <summary>
         ''' Reads the active document, not doc; a caller cannot load a different one.
@@ -59,8 +59,7 @@ Public Class FrmMain
 
 
     Friend Sub UpdateTitle()
-        Dim navigator As BatchAttEditDocument = docHost.mDocument0s.ActiveDocument
-        Me.Text = StringTable.CachedText75 & navigator.FilePath
+        Me.Text = StringTable.CachedText75 & docHost.mDocument0s.ActiveDocument.FilePath
 
     End Sub
 
@@ -115,9 +114,8 @@ Public Class FrmMain
     Friend Sub SaveDocumentSettings(Optional ByVal doc As BatchAttEditDocument = Nothing)
 
         doc.Data.DrawingPaths = fileList.AllFiles(False)
-        Dim ColumnWidthsList As List(Of String) = Nothing
 
-        doc.Data.ColumnWidths = dgvAttSheet.CurrentColWidths(ColumnWidthsList)
+        doc.Data.ColumnWidths = dgvAttSheet.CurrentColWidths(Nothing)
         doc.Data.QuickScan = chQuickScan.Checked
         doc.Data.MLeader = chMLeader.Checked
         doc.Data.ATTSYNC = chAttSync.Checked
@@ -190,8 +188,8 @@ Public Class FrmMain
 
         dgvAttSheet = New dgvAttributesSpreadsheet(dgvSpreadsheet, progBar, cmdCancel)
 
-        AddHandler DirectCast(dgvAttSheet, datagridSpreadsheet).Modified, AddressOf dgvAttSheet_Modified
-        AddHandler DirectCast(dgvAttSheet, datagridSpreadsheet).Filtered, AddressOf dgvAttSheet_Filtered
+        AddHandler dgvAttSheet.Modified, AddressOf dgvAttSheet_Modified
+        AddHandler dgvAttSheet.Filtered, AddressOf dgvAttSheet_Filtered
         AddHandler dgvAttSheet.Log, AddressOf dgvAttSheet_Log
         AddHandler dgvAttSheet.LogSumOnDrawing, AddressOf listViewItem_Log
 
@@ -199,7 +197,7 @@ Public Class FrmMain
 
         fileList = New AutoFileListView(lvDrawing, cmsFileList, cmdAdd, cmdRemove, cmdReload, cmdOpen, Nothing, Nothing)
 
-        AddHandler fileList.FileChanged, AddressOf ShowAttInExcel
+        AddHandler fileList.FileChanged, AddressOf fileList_FileChanged
 
         fileList.fileBrowserTitle = StringTable.CachedText79
         fileList.fileExtensionFilter = StringTable.CachedText80
@@ -222,18 +220,17 @@ Public Class FrmMain
         Me.ResumeLayout()
         Form1_Resize(Me, Nothing)
 
-        auProgressDgvSpreadsheet_ProgressDataGridView()
-        auFileBrowserProgressing()
+        WireSheetProgressEvents()
+        WireFileListProgressEvents()
 
     End Sub
 
-    Private Sub auProgressDgvSpreadsheet_ProgressDataGridView()
-        Dim x As datagridSpreadsheet = dgvAttSheet
-        AddHandler x.RunFilterProgressing, AddressOf dgvAttSheet_ProgressDatagridSpreadsheet
-        AddHandler x.Filtered, AddressOf dgvAttSheet_FilteredApplied
+    Private Sub WireSheetProgressEvents()
+        AddHandler dgvAttSheet.RunFilterProgressing, AddressOf dgvAttSheet_ProgressDatagridSpreadsheet
+        AddHandler dgvAttSheet.Filtered, AddressOf dgvAttSheet_FilteredApplied
     End Sub
 
-    Private Sub auFileBrowserProgressing()
+    Private Sub WireFileListProgressEvents()
         AddHandler fileList.Progressing, AddressOf auFileBrowser_Progressing
         AddHandler fileList.ProgressingDone, AddressOf auFileBrowser_ProgressingDone
     End Sub
@@ -299,25 +296,22 @@ Public Class FrmMain
 
 
     Private Sub dgvAttSheet_Log(ByVal s As String, Optional ByVal as_error As Boolean = False)
-        Dim q As String = Environment.NewLine
-        tbLog.AppendText(q & s)
+        tbLog.AppendText(Environment.NewLine & s)
     End Sub
 
-    Private Sub listViewItem_Log(files As String, log As String)
-        With fileList.ListViewItem(files)
+    Private Sub listViewItem_Log(path As String, log As String)
+        With fileList.ListViewItem(path)
 
-            Dim col As ListViewItem.ListViewSubItem = Nothing
             ' The status is column 1; the subitem is created when missing.
             If .SubItems.Count < 2 Then
                 .SubItems.Add(StringTable.CachedText2)
             End If
-            col = .SubItems(1)
-            col.Text = log
+            .SubItems(1).Text = log
         End With
     End Sub
 
 
-    Private Sub ShowAttInExcel(ByVal doc_paths As List(Of String), ByVal removed As Boolean, Optional ByVal reload As Boolean = False, Optional ByVal NewDoc As Boolean = False)
+    Private Sub fileList_FileChanged(ByVal doc_paths As List(Of String), ByVal removed As Boolean, Optional ByVal reload As Boolean = False, Optional ByVal NewDoc As Boolean = False)
 
         If suppressLoad Then Exit Sub
 
@@ -357,13 +351,13 @@ Public Class FrmMain
 
         ' -1 means no selection to restore. SelectedCells(0) throws when nothing is selected,
         ' which the Try absorbs.
-        Dim sco As Integer = -1
-        Dim sci As Integer = -1
+        Dim selectedRow As Integer = -1
+        Dim selectedCol As Integer = -1
 
         If reload Then
             Try
-                sco = dgvSpreadsheet.SelectedCells(0).RowIndex
-                sci = dgvSpreadsheet.SelectedCells(0).ColumnIndex
+                selectedRow = dgvSpreadsheet.SelectedCells(0).RowIndex
+                selectedCol = dgvSpreadsheet.SelectedCells(0).ColumnIndex
             Catch
             End Try
         End If
@@ -373,10 +367,10 @@ Public Class FrmMain
 
         ' Restores by index, not by block, so after a reload that reorders rows another cell may
         ' be selected. Row and column 0 are never restored.
-        If reload AndAlso sco > 0 AndAlso sci > 0 Then
+        If reload AndAlso selectedRow > 0 AndAlso selectedCol > 0 Then
             dgvSpreadsheet.ClearSelection()
             Try
-                dgvSpreadsheet.Rows(sco).Cells(sci).Selected = True
+                dgvSpreadsheet.Rows(selectedRow).Cells(selectedCol).Selected = True
             Catch
             End Try
         End If
@@ -388,44 +382,44 @@ Public Class FrmMain
 
         tbLog.Text = StringTable.CachedText2
 
-        Dim bref As String = cmdBlockNameFilter.Text
+        Dim wildcards As String = cmdBlockNameFilter.Text
 
         ' An empty filter is replaced by CachedText83 before loading.
-        If bref = StringTable.CachedText2 Then bref = StringTable.CachedText83
+        If wildcards = StringTable.CachedText2 Then wildcards = StringTable.CachedText83
 
-        doEvents(True)
+        SetBusy(True)
 
-        dgvAttSheet.Load(bref, doc_paths, True, False, chQuickScan.Checked, chMLeader.Checked, chMLeader.Text = StringTable.CachedText76, reload)
+        dgvAttSheet.Load(wildcards, doc_paths, True, False, chQuickScan.Checked, chMLeader.Checked, chMLeader.Text = StringTable.CachedText76, reload)
 
-        doEvents(False)
+        SetBusy(False)
 
         ' The per-drawing summary is skipped when loading was canceled or the filter is empty or
         ' CachedText83.
         If Not dgvAttributesSpreadsheet.Canceled AndAlso dgvAttSheet.WildCards <> StringTable.CachedText2 AndAlso dgvAttSheet.WildCards <> StringTable.CachedText83 Then
-            dgvAttSheet_LogSumOnDrawing()
+            LogBlockNames()
         End If
         ' Canceled is shared state; it is reset so the next load does not look canceled.
         dgvAttributesSpreadsheet.Canceled = False
     End Sub
 
     ''' <summary>
-    ''' Despite the name, this does not pump messages. True hides the bottom buttons and suspends
+    ''' This does not pump messages. True hides the bottom buttons and suspends
     ''' layout for a long operation; False restores them and recomputes Apply and the
     ''' filter-dependent states. Calls must be paired.
     ''' </summary>
-    Private Sub doEvents(ByVal init As Boolean)
+    Private Sub SetBusy(ByVal busy As Boolean)
 
-        Dim cems As List(Of Control) = New List(Of Control) From {cmdZoomTo, cmdSelectOnScreen, cmdFitColumns, btnApply, lbFilterStatus, cmdClose, cmdCloneRows}
+        Dim bottomControls As List(Of Control) = New List(Of Control) From {cmdZoomTo, cmdSelectOnScreen, cmdFitColumns, btnApply, lbFilterStatus, cmdClose, cmdCloneRows}
 
         ' cmdActivate is only toggled while unactivated, so it stays hidden once activation
         ' succeeds.
-        If Not isActivated Then cems.Add(cmdActivate)
+        If Not isActivated Then bottomControls.Add(cmdActivate)
 
-        For Each c As Control In cems
-            c.Visible = Not init
+        For Each c As Control In bottomControls
+            c.Visible = Not busy
         Next
 
-        If init Then
+        If busy Then
             dgvSpreadsheet.SuspendLayout()
             cmdClose.SuspendLayout()
         Else
@@ -438,7 +432,7 @@ Public Class FrmMain
     End Sub
 
 
-    Private Sub btnDONE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Me.Close()
     End Sub
 
@@ -452,20 +446,20 @@ Public Class FrmMain
             Exit Sub
         End If
 
-        doEvents(True)
+        SetBusy(True)
 
         ' The warning shows only when the document does not allow editing on locked layers.
         dgvAttSheet.ShowLockedLayersWarning = Not docHost.ActiveDocument.Data.EditLockedLayers
 
         Dim done As Boolean = dgvAttSheet.Apply(FixBlocks)
 
-        doEvents(False)
+        SetBusy(False)
 
         ' Apply stays enabled when Apply returns False, so the user can retry.
         btnApply.Enabled = Not done
     End Sub
 
-    Private Sub dgvAttSheet_LogSumOnDrawing()
+    Private Sub LogBlockNames()
 
         Dim names As List(Of String) = dgvAttSheet.BlockNames(False)
 
@@ -508,7 +502,7 @@ Public Class FrmMain
             Dim df As List(Of String) = fileList.AllFiles(False)
 
             If df.Count > 0 Then
-                ShowAttInExcel(df, False)
+                fileList_FileChanged(df, False)
             End If
         End If
     End Sub
@@ -529,7 +523,7 @@ Public Class FrmMain
         End If
     End Sub
 
-    Private Sub btnAdd_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub cmdAddMenu_Click(ByVal sender As Object, ByVal e As EventArgs)
         cmsFileList.Show(cmdAddMenu, New Point(2, cmdAddMenu.Height))
     End Sub
 
@@ -541,8 +535,7 @@ Public Class FrmMain
 
         If dgvAttSheet Is Nothing Then Exit Sub
         If dgvAttSheet.IsModified() Then
-            Dim msg As Windows.Forms.DialogResult = MessageBox.Show(StringTable.CachedText89, defTitle, MessageBoxButtons.OKCancel)
-            If msg = Windows.Forms.DialogResult.Cancel Then
+            If MessageBox.Show(StringTable.CachedText89, defTitle, MessageBoxButtons.OKCancel) = Windows.Forms.DialogResult.Cancel Then
                 e.Cancel = True
                 Exit Sub
             End If
@@ -565,8 +558,7 @@ Public Class FrmMain
     Private Sub dgvSpreadsheet_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs)
         Dim paths As List(Of String) = dgvAttSheet.SelectedDwgPaths()
         For Each lvi As ListViewItem In lvDrawing.Items
-            Dim f As String = fileList.GetFile(lvi.Index, False)
-            lvi.Selected = paths.Contains(f)
+            lvi.Selected = paths.Contains(fileList.GetFile(lvi.Index, False))
         Next
     End Sub
 
@@ -583,10 +575,10 @@ Public Class FrmMain
             Exit Sub
         End If
 
-        Dim s, f As Integer
+        Dim selected, all As Integer
 
-        dgvAttSheet.FilterStatus(s, f)
-        If s = 0 Then
+        dgvAttSheet.FilterStatus(selected, all)
+        If selected = 0 Then
             MessageBox.Show(StringTable.CachedText90, defTitle)
             tbLog.AppendText(Environment.NewLine & StringTable.CachedText91)
             Exit Sub
@@ -604,7 +596,7 @@ Public Class FrmMain
     Private Sub ExportAttributes2Csv()
 
         Dim sfd As New SaveFileDialog()
-        SetSaveDialogFilter(sfd, StringTable.CachedText92)
+        SetSaveDialogPath(sfd, StringTable.CachedText92)
 
         dgvAttSheet.Export2CSV(StringTable.CachedText2, StringTable.CachedText93, True, StringTable.CachedText2, StringTable.CachedText2, sfd)
 
@@ -615,7 +607,7 @@ Public Class FrmMain
     ''' export default setting, then the first visible row's drawing folder and name, then
     ''' SaveFolderPath.
     ''' </summary>
-    Private Sub SetSaveDialogFilter(ByVal sfd As SaveFileDialog, ByVal ext As String)
+    Private Sub SetSaveDialogPath(ByVal sfd As SaveFileDialog, ByVal ext As String)
 
         If BrimeBex.Properties.Settings.Default.ExportDefault Then
             Try
@@ -698,7 +690,7 @@ Public Class FrmMain
             .FilterIndex = 0,
             .Title = StringTable.CachedText96}
 
-        SetSaveDialogFilter(sfd, StringTable.CachedText97)
+        SetSaveDialogPath(sfd, StringTable.CachedText97)
 
         sfd.RestoreDirectory = False
         sfd.CheckFileExists = False
@@ -846,20 +838,18 @@ Public Class FrmMain
         ' The autofilter covers the header and every written row, e.g. 3 rows over 6 columns gives
         ' A1:F4.
         lastRow = row_sp - 1
-        Dim ra As ExcelRange = ws.Cells(1, 1, lastRow, lastcol)
-        ra.AutoFilter = True
+        ws.Cells(1, 1, lastRow, lastcol).AutoFilter = True
 
 
         ' Writes the file, then opens it by starting CachedText105. Any failure in either step is
         ' rethrown with only the output path, so callers show this text, not the underlying error.
         Try
-            Dim bin() As Byte = pck.GetAsByteArray()
-            IO.File.WriteAllBytes(outputfile, bin)
-            Dim str As ProcessStartInfo = New ProcessStartInfo
-            str.FileName = StringTable.CachedText105
-            str.Arguments = StringTable.CachedText106 & outputfile & StringTable.CachedText107
+            IO.File.WriteAllBytes(outputfile, pck.GetAsByteArray())
+            Dim startInfo As ProcessStartInfo = New ProcessStartInfo
+            startInfo.FileName = StringTable.CachedText105
+            startInfo.Arguments = StringTable.CachedText106 & outputfile & StringTable.CachedText107
 
-            System.Diagnostics.Process.Start(str)
+            System.Diagnostics.Process.Start(startInfo)
             Return True
         Catch
             Throw New Exception(StringTable.CachedText108 & Environment.NewLine & outputfile)
@@ -911,14 +901,13 @@ Public Class FrmMain
                     s.ShowDialog()
 
                     If s.DialogResult = DialogResult.OK Then
-                        Dim s1 As String = DirectCast(s.SelectItem, String)
-                        ws = ed.Workbook.Worksheets(s1)
+                        ws = ed.Workbook.Worksheets(DirectCast(s.SelectItem, String))
 
-                        doEvents(True)
+                        SetBusy(True)
 
                         importWorksheet2Spreadsheet(ws)
 
-                        doEvents(False)
+                        SetBusy(False)
 
                         ' After import, Apply is enabled whenever any data row exists, since
                         ' imported values are meant to be written back.
@@ -1049,7 +1038,6 @@ Public Class FrmMain
         Do
             Dim rg As ExcelRange = ws.Cells(1, iCol)
             If rg.Value Is Nothing OrElse rg.Value.ToString = StringTable.CachedText2 Then
-                iCol = 0
                 Return 0
             End If
 
@@ -1077,10 +1065,10 @@ Public Class FrmMain
     ''' Each narrower width band collapses one more button to icon-only, starting with CloneRows.
     ''' The buttons are then chained leftwards from btnApply.
     ''' </summary>
-    Private Sub secondButtons()
+    Private Sub ArrangeBottomButtons()
 
         If Me.Width > 1600 Then
-            updateButtons(cmdSelectOnScreen, show2ndButton:=False)
+            updateButtons(cmdSelectOnScreen, iconOnly:=False)
             updateButtons(cmdZoomTo, False)
             updateButtons(cmdFitColumns, False)
             updateButtons(cmdCloneRows, False)
@@ -1119,9 +1107,9 @@ Public Class FrmMain
     ''' A collapsed button keeps its caption in Tag. Text is saved only when non-empty, so
     ''' collapsing twice does not overwrite Tag with the blank.
     ''' </summary>
-    Private Sub updateButtons(ByVal btn As Button, ByVal show2ndButton As Boolean)
+    Private Sub updateButtons(ByVal btn As Button, ByVal iconOnly As Boolean)
 
-        If show2ndButton Then
+        If iconOnly Then
             If btn.Text <> StringTable.CachedText2 Then
                 btn.Tag = btn.Text
             End If
@@ -1154,47 +1142,47 @@ Public Class FrmMain
             pnlLog.Height = CInt(Fix(pnlLeft.Height * 0.7))
         End If
 
-        secondButtons()
+        ArrangeBottomButtons()
 
         pnlDgvContainer.Dock = DockStyle.Fill
         dgvSpreadsheet.Dock = DockStyle.Fill
 
     End Sub
 
-    Private Sub FloatControlsRight(ByVal ctrl1 As Control, ByVal ctrl2 As Control)
-        ctrl2.Top = ctrl1.Top
-        ' Places ctrl2 12 px left of ctrl1, e.g. Left 611 and width 190 give 409.
-        ctrl2.Left = ctrl1.Left - 12 - ctrl2.Width
+    Private Sub FloatControlsRight(ByVal fixedCtrl As Control, ByVal movedCtrl As Control)
+        movedCtrl.Top = fixedCtrl.Top
+        ' Places movedCtrl 12 px left of fixedCtrl, e.g. Left 611 and width 190 give 409.
+        movedCtrl.Left = fixedCtrl.Left - 12 - movedCtrl.Width
     End Sub
 
-    Private Sub FloatControlsLeft(ByVal ctrl1 As Control, ByVal ctrl2 As Control)
-        ctrl2.Top = ctrl1.Top
-        ' Places ctrl2 24 px right of ctrl1.
-        ctrl2.Left = ctrl1.Left + 24 + ctrl1.Width
+    Private Sub FloatControlsLeft(ByVal fixedCtrl As Control, ByVal movedCtrl As Control)
+        movedCtrl.Top = fixedCtrl.Top
+        ' Places movedCtrl 24 px right of fixedCtrl.
+        movedCtrl.Left = fixedCtrl.Left + 24 + fixedCtrl.Width
     End Sub
 
-    Private Sub cbAllDrawing2Layouts_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chMLeader_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         ' Only checking reloads; unchecking leaves the loaded rows.
         If chMLeader.Checked AndAlso Not dgvAttSheet Is Nothing Then
-            doEvents(True)
+            SetBusy(True)
             dgvAttSheet.Reload(chQuickScan.Checked, chMLeader.Checked, chMLeader.Text = StringTable.CachedText76)
-            doEvents(False)
+            SetBusy(False)
         End If
 
     End Sub
 
 
-    Private Sub rbtnQuickScan_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chQuickScan_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
     End Sub
 
     Private Sub cbAttSYNC_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        doEvents(True)
+        SetBusy(True)
         dgvAttSheet.ATTSYNC = chAttSync.Checked
-        doEvents(False)
+        SetBusy(False)
     End Sub
 
-    Private Sub btnCheckOption_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdOptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         Dim opt As New frmScanOptions
         opt.chQuickScan.Checked = chQuickScan.Checked
@@ -1252,7 +1240,7 @@ Public Class FrmMain
             dgvAttributesSpreadsheet.Imperial = docHost.ActiveDocument.Data.LengthInImperial
             dgvAttributesSpreadsheet.Precision = docHost.ActiveDocument.Data.LengthPrecision.ToString(StringTable.CachedText120)
 
-            doEvents(True)
+            SetBusy(True)
 
             ' Errors from UpdateEditOptions are ignored so the bottom buttons are always restored.
             Try
@@ -1260,7 +1248,7 @@ Public Class FrmMain
             Catch
             End Try
 
-            doEvents(False)
+            SetBusy(False)
 
         End If
 
@@ -1371,9 +1359,9 @@ Public Class FrmMain
             cmdBlockNameFilter.Text = StringTable.CachedText2
             fileList.Add(fileName)
             suppressLoad = False
-            doEvents(True)
+            SetBusy(True)
             dgvAttSheet.LoadSelection(ss)
-            doEvents(False)
+            SetBusy(False)
             Exit Sub
         End If
 
@@ -1486,7 +1474,6 @@ Public Class FrmMain
     Private Sub cmdCloneRows_Click(sender As Object, e As EventArgs)
         If dgvSpreadsheet.SelectedCells Is Nothing Then Exit Sub
         If dgvSpreadsheet.SelectedCells.Count = 0 Then Exit Sub
-        Dim row As DataGridViewRow = dgvSpreadsheet.SelectedCells(0).OwningRow
         dgvAttSheet.CloneSelectedRows()
     End Sub
 
@@ -1613,7 +1600,7 @@ Public Class FrmMain
 
     Private Sub dgvAttSheet_ProgressDatagridSpreadsheet(sender As Object, e As EventArgs)
         If Not progBar.Visible Then
-            doEvents(True)
+            SetBusy(True)
             ' The maximum excludes the filter row. The first tick sets up the bar, later ticks
             ' only advance it.
             progBar.Maximum = dgvSpreadsheet.Rows.Count - 1
@@ -1637,7 +1624,7 @@ Public Class FrmMain
         If progressActive Then
             progBar.Hide()
             progressActive = False
-            doEvents(False)
+            SetBusy(False)
             ' The bar is narrowed again on hide, e.g. 788 - 4 × 4 = 772.
             progBar.Width = cmdCancel.Left - progBar.Left * 4
         End If
@@ -1647,7 +1634,7 @@ Public Class FrmMain
         ' The bar appears only after more than 5 folders are found. Its maximum follows the
         ' running count, never below 5.
         If Not progBar.Visible AndAlso fileList.ProgressingFolderFound > 5 Then
-            doEvents(True)
+            SetBusy(True)
             progBar.Maximum = fileList.ProgressingFolderFound
             progBar.Value = 0
             progBar.Show()
@@ -1670,7 +1657,7 @@ Public Class FrmMain
         If progressActive Then
             progBar.Hide()
             progressActive = False
-            doEvents(False)
+            SetBusy(False)
             cmdCancel.Visible = False
         End If
     End Sub

@@ -67,8 +67,7 @@ Public Class AttData
     End Sub
 
     Friend Overridable Function CloneWithParent(newparent As BrefData) As AttData
-        Dim att As New AttData(Me, newparent)
-        Return att
+        Return New AttData(Me, newparent)
     End Function
 
     ''' <summary>
@@ -143,10 +142,6 @@ Public Class AttData
     ''' <param name="cell">cell is a listcell of a datagridview</param>
     ''' <remarks></remarks>
     Overridable Sub LoadToCell(cell As DataGridViewCell, style_cellhasformatorfield As DataGridViewCellStyle)
-
-        If Not AllowedValues Is Nothing Then
-            Dim af = AllowedValues.Count
-        End If
 
         cell.Value = Value
 
@@ -265,7 +260,6 @@ Public Class AttData
         attref.UpgradeOpen()
 
         Dim val = Value
-        Dim textcode = editedmtextcode
 
         ' When a code is pending, the code is written instead of its evaluated text, so the fields
         ' survive.
@@ -428,17 +422,13 @@ Public Class AttData_Ex_Double
     ''' </summary>
     Private Sub UpdateEditedValue()
         Try
-            Dim valfailed As Boolean = False
-            Dim valresult As Double = 0
-
             '               if property has been edited again, then convert it to double if there is to be changed to imperial/metric
             If Not editedvalue Is Nothing Then
 
                 'convert new string format to Double format
                 '' this is not needed, but do it. It sets imperial units.
                 Try
-                    valresult = Commons4.ValX(editedvalue, valfailed)
-                    editedvalue = dgvAttributesSpreadsheet.ValueToString(valresult, Imperial)
+                    editedvalue = dgvAttributesSpreadsheet.ValueToString(Commons4.ValX(editedvalue, False), Imperial)
                 Catch
                 End Try
 
@@ -457,8 +447,7 @@ Public Class AttData_Ex_Double
     End Sub
 
     Friend Overrides Function CloneWithParent(newparent As BrefData) As AttData
-        Dim att As New AttData_Ex_Double(Me, newparent)
-        Return att
+        Return New AttData_Ex_Double(Me, newparent)
     End Function
 
     ''' <summary>
@@ -480,8 +469,7 @@ Public Class AttData_Ex_Double
     ''' The number is parsed back from Value before the edit is cleared.
     ''' </summary>
     Public Overrides Sub ChangeApplied()
-        Dim valresult As Boolean = False
-        mDoubleValue = Commons4.ValX(Value, valresult)
+        mDoubleValue = Commons4.ValX(Value, False)
         mValue = dgvAttributesSpreadsheet.ValueToString(mDoubleValue, Imperial)
         editedvalue = Nothing
     End Sub
@@ -567,8 +555,7 @@ Public Class AttData_Ex_String
     End Sub
 
     Friend Overrides Function CloneWithParent(newparent As BrefData) As AttData
-        Dim att As New AttData_Ex_String(Me, newparent)
-        Return att
+        Return New AttData_Ex_String(Me, newparent)
     End Function
 
     Public Sub New(brefD As BrefData, Value As String, ColumnHeaderAsTag As String)
@@ -606,7 +593,6 @@ Public Class AttData_Ex_String
     ''' </summary>
     Public Overrides Sub Apply(att2 As AttData, mDwg As AcadDrawing, unlockL As UnlockLayer, Optional abref2 As AcadBlockReference = Nothing)
         abref2.BlockReference.UpgradeOpen()
-        Dim bbasept As Point3d = abref2.BlockReference.Position
 
         abref2.GetDynProp(BrefData.TagFromDynamicProp(tag), Value)
         ChangeApplied()

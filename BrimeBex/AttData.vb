@@ -309,8 +309,8 @@ Public Class AttData
 
     End Property
 
-    Friend Sub New(bddata As BrefData)
-        parent = bddata
+    Friend Sub New(brefD As BrefData)
+        parent = brefD
     End Sub
     Private Sub Updatevalue(attref As AttributeReference, mDwg As AcadDrawing)
 

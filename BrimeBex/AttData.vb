@@ -153,7 +153,7 @@ Public Class AttData
         ' value.
         If Not editedmtextcode Is Nothing Then
             cell.Style = style_cellhasformatorfield
-            cell.ToolTipText = My.Resources.message57
+            cell.ToolTipText = My.Resources.FieldsOrFormatTooltip
         End If
 
     End Sub
@@ -270,10 +270,10 @@ Public Class AttData
         ' Only the first of the two markers found is replaced.
         If isMultilines Then
             '' update attribute value from aci file loaded into dgv)
-            If val.Contains(My.Resources.message49) Then
-                val = val.Replace(My.Resources.message49, My.Resources.message48)
-            ElseIf val.Contains(My.Resources.message50) Then
-                val = val.Replace(My.Resources.message50, My.Resources.message48)
+            If val.Contains(vbCrLf) Then
+                val = val.Replace(vbCrLf, My.Resources.ParagraphCode)
+            ElseIf val.Contains(vbLf) Then
+                val = val.Replace(vbLf, My.Resources.ParagraphCode)
             End If
         End If
 
@@ -515,13 +515,13 @@ Public Class AttData_Ex_Double
             ' The three position tags move the block. Any other tag is written as a dynamic
             ' property named by the tag without its prefix.
             Select Case att2.tag
-                Case My.Resources.message46
+                Case BrefData.positionXTag
                     bbasept = New Point3d(mDoubleValue, bbasept.Y, bbasept.Z)
                     ApplyTranslation(abref2, bbasept)
-                Case My.Resources.message44
+                Case BrefData.positionYTag
                     bbasept = New Point3d(bbasept.X, mDoubleValue, bbasept.Z)
                     ApplyTranslation(abref2, bbasept)
-                Case My.Resources.message47
+                Case BrefData.positionZTag
                     bbasept = New Point3d(bbasept.X, bbasept.Y, mDoubleValue)
                     ApplyTranslation(abref2, bbasept)
                 Case Else

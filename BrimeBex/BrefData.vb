@@ -234,19 +234,19 @@ Public Class BrefData
 
         ' Each entry is inserted at index 0 in the order Z, Y, X, so X, Y and Z end up as the
         ' first columns.
-        Dim att2d As AttData_Ex_Double = New AttData_Ex_Double(Me, Position.Z, My.Resources.message47, dgvAttributesSpreadsheet.Imperial)
+        Dim att2d As AttData_Ex_Double = New AttData_Ex_Double(Me, Position.Z, positionZTag, dgvAttributesSpreadsheet.Imperial)
         Add(att2d, True)
-        att2d = New AttData_Ex_Double(Me, Position.Y, My.Resources.message44, dgvAttributesSpreadsheet.Imperial)
+        att2d = New AttData_Ex_Double(Me, Position.Y, positionYTag, dgvAttributesSpreadsheet.Imperial)
         Add(att2d, True)
-        att2d = New AttData_Ex_Double(Me, Position.X, My.Resources.message46, dgvAttributesSpreadsheet.Imperial)
+        att2d = New AttData_Ex_Double(Me, Position.X, positionXTag, dgvAttributesSpreadsheet.Imperial)
         Add(att2d, True)
 
 
         If abref.BlockReference.IsDynamicBlock Then
             '' save Dynamic  properties
             For Each dp As DynamicBlockReferenceProperty In abref.BlockReference.DynamicBlockReferencePropertyCollection
-                ' The property named by message45 is not listed.
-                If dp.PropertyName = My.Resources.message45 Then Continue For
+                ' The property named by OriginProperty is not listed.
+                If dp.PropertyName = My.Resources.OriginProperty Then Continue For
 
                 If dp.UnitsType = DynamicBlockReferencePropertyUnitsType.Distance Then
                     att2d = New AttData_Ex_Double(Me, DirectCast(dp.Value, Double), dp.PropertyName, dgvAttributesSpreadsheet.Imperial)
@@ -280,7 +280,7 @@ Public Class BrefData
     Private Sub Add(att2d As AttData, Optional insertatfirst As Boolean = False) 'this insert is to set position data at the beginning to show it as first column
         If Not insertatfirst Then 'if adding elements orig attributes
             att2d.tag = DynamicPropTag(att2d.tag)
-            att2d.prompt = My.Resources.message51
+            att2d.prompt = My.Resources.DynamicPropertyPrompt
             attDatas.Add(att2d)
             attDatasSynced.Add(att2d)
         Else
@@ -296,7 +296,7 @@ Public Class BrefData
         ' the owner's block name and layoutTab stays at -1.
         If breco.IsLayout Then
             Dim lay As Layout = CType(tran.GetObject(breco.LayoutId, OpenMode.ForRead), Layout)
-            layout = My.Resources.message43 & lay.LayoutName & "]"
+            layout = My.Resources.LayoutPrefix & lay.LayoutName & "]"
             layoutTab = lay.TabOrder
         Else
             layout = ent.BlockName

@@ -4,21 +4,15 @@ Namespace My.Resources
     ''' </summary>
     Friend Module Resources
         ''' <summary>Starts the place of a block in a layout: Layout[name].</summary>
-        Friend Const message43 As String = "Layout["
-        ''' <summary>The tags of the position columns; they equal BrefData.positionXTag, Y and Z.</summary>
-        Friend Const message46 As String = BrefData.positionXTag
-        Friend Const message44 As String = BrefData.positionYTag
-        Friend Const message47 As String = BrefData.positionZTag
+        Friend Const LayoutPrefix As String = "Layout["
         ''' <summary>The dynamic property that the host adds to every dynamic block for its base point.</summary>
-        Friend Const message45 As String = "Origin"
-        ''' <summary>The MText paragraph code, and the two line breaks that a cell can hold.</summary>
-        Friend Const message48 As String = "\P"
-        Friend Const message49 As String = vbCrLf
-        Friend Const message50 As String = vbLf
+        Friend Const OriginProperty As String = "Origin"
+        ''' <summary>The MText paragraph code, which a line break (vbCrLf or vbLf) of a cell becomes.</summary>
+        Friend Const ParagraphCode As String = "\P"
         ''' <summary>The prompt of the dynamic-property columns.</summary>
-        Friend Const message51 As String = "Dynamic property"
+        Friend Const DynamicPropertyPrompt As String = "Dynamic property"
         ''' <summary>The tooltip of a cell whose value carries field or format codes.</summary>
-        Friend Const message57 As String = "The value holds fields or formatting codes: they are written back with it."
+        Friend Const FieldsOrFormatTooltip As String = "The value holds fields or formatting codes: they are written back with it."
         ''' <summary>The sheet's log and the status of a drawing.</summary>
         Friend Const msgRead As String = "{0}: {1} block(s) read."
         Friend Const msgBlocks As String = "{0} block(s)"

@@ -133,11 +133,11 @@ Public Class BrefData
         attDatasSynced = New List(Of AttData)
         ' textstrings and textcodestrings are read at the same index as attdefs. For example, tags
         ' A, B, A give counters 1, 1, 2.
-        Dim ii = 0
+        Dim index = 0
         Dim taglistForPromptCounters As New List(Of String)
         For Each attid In attdefs
-            Dim textstring = textstrings(ii)
-            Dim textcodestring = textcodestrings(ii)
+            Dim textstring = textstrings(index)
+            Dim textcodestring = textcodestrings(index)
             Dim attdef As AttributeDefinition = TryCast(tran.GetObject(attid, OpenMode.ForRead), AttributeDefinition)
             Dim tag = attdef.Tag.ToUpper
             Dim tagCounter = 0
@@ -149,9 +149,9 @@ Public Class BrefData
             Dim attd As New AttData(attdef, Me, tagCounter, textstring, textcodestring)
             attDatas.Add(attd)
             attDatasSynced.Add(attd)
-            ii = ii + 1
+            index = index + 1
         Next
-        Me.Load(leader, tran)
+        Me.LoadLayout(leader, tran)
 
     End Sub
 
@@ -167,12 +167,12 @@ Public Class BrefData
 
         ' Pass 1 reads the attributes as they are. Pass 2 syncs them with the block definition and
         ' reads them again into attDatasSynced.
-        For ii = 1 To 2
+        For pass = 1 To 2
 
             ' Skipping the sync leaves attDatasSynced without attribute entries.
-            If noneedAttSync AndAlso ii = 2 Then Exit For
+            If noneedAttSync AndAlso pass = 2 Then Exit For
 
-            If ii = 2 Then
+            If pass = 2 Then
 
                 ''' sync attributes block to update the graphics, and the reference attributes values
                 AcadAttributeCommons.AttributesSYNC(bdNewDefinition, abref.BlockReference, mTrans, False)
@@ -205,7 +205,7 @@ Public Class BrefData
                     attd = New AttData(attref, Me, tagCounter, attdef.Prompt, mDwg)
                 End If
 
-                If ii = 1 Then
+                If pass = 1 Then
                     attDatas.Add(attd)
                 Else
                     attDatasSynced.Add(attd)
@@ -217,7 +217,7 @@ Public Class BrefData
         layer = abref.BlockReference.Layer
 
 
-        Me.Load(abref.BlockReference, mTrans)
+        Me.LoadLayout(abref.BlockReference, mTrans)
         ' After the sync, an entry that had fields keeps its value and layer from before the sync.
         If attDatas.Count > 0 OrElse attDatasSynced.Count > 0 Then
             For Each adCurr In attDatasSynced
@@ -289,13 +289,13 @@ Public Class BrefData
         End If
     End Sub
 
-    Private Sub Load(ent As Entity, tran As Autodesk.AutoCAD.DatabaseServices.Transaction)
-        Dim breco As BlockTableRecord = CType(tran.GetObject(ent.BlockId, OpenMode.ForRead), BlockTableRecord)
+    Private Sub LoadLayout(ent As Entity, tran As Autodesk.AutoCAD.DatabaseServices.Transaction)
+        Dim owner As BlockTableRecord = CType(tran.GetObject(ent.BlockId, OpenMode.ForRead), BlockTableRecord)
 
         ' Entities in a layout record its name and tab order. For any other owner, layout holds
         ' the owner's block name and layoutTab stays at -1.
-        If breco.IsLayout Then
-            Dim lay As Layout = CType(tran.GetObject(breco.LayoutId, OpenMode.ForRead), Layout)
+        If owner.IsLayout Then
+            Dim lay As Layout = CType(tran.GetObject(owner.LayoutId, OpenMode.ForRead), Layout)
             layout = My.Resources.LayoutPrefix & lay.LayoutName & "]"
             layoutTab = lay.TabOrder
         Else

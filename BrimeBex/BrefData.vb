@@ -179,14 +179,8 @@ Public Class BrefData
             End If
 
 
-            Dim attrefsCol As AttributeCollection = Nothing
-
-
-            attrefsCol = abref.BlockReference.AttributeCollection
-
-
             Dim taglistForPromptCounters As New List(Of String)
-            For Each attrefId As ObjectId In attrefsCol
+            For Each attrefId As ObjectId In abref.BlockReference.AttributeCollection
                 If attrefId.IsErased Then Continue For
                 Dim attref As AttributeReference = CType(mTrans.GetObject(attrefId, OpenMode.ForRead), AttributeReference)
                 Dim attdef = AcadAttributeCommons.FindAttributeDef(attref, abref.BlockReference, mDwg)

@@ -228,12 +228,12 @@ Public Class BrefData
 
         ' Each entry is inserted at index 0 in the order Z, Y, X, so X, Y and Z end up as the
         ' first columns.
-        Dim att2d As AttData_Ex_Double = New AttData_Ex_Double(Me, Position.Z, positionZTag, dgvAttributesSpreadsheet.Imperial)
-        Add(att2d, True)
-        att2d = New AttData_Ex_Double(Me, Position.Y, positionYTag, dgvAttributesSpreadsheet.Imperial)
-        Add(att2d, True)
-        att2d = New AttData_Ex_Double(Me, Position.X, positionXTag, dgvAttributesSpreadsheet.Imperial)
-        Add(att2d, True)
+        Dim numberAtt As AttData_Ex_Double = New AttData_Ex_Double(Me, Position.Z, positionZTag, dgvAttributesSpreadsheet.Imperial)
+        Add(numberAtt, True)
+        numberAtt = New AttData_Ex_Double(Me, Position.Y, positionYTag, dgvAttributesSpreadsheet.Imperial)
+        Add(numberAtt, True)
+        numberAtt = New AttData_Ex_Double(Me, Position.X, positionXTag, dgvAttributesSpreadsheet.Imperial)
+        Add(numberAtt, True)
 
 
         If abref.BlockReference.IsDynamicBlock Then
@@ -243,21 +243,21 @@ Public Class BrefData
                 If dp.PropertyName = My.Resources.OriginProperty Then Continue For
 
                 If dp.UnitsType = DynamicBlockReferencePropertyUnitsType.Distance Then
-                    att2d = New AttData_Ex_Double(Me, DirectCast(dp.Value, Double), dp.PropertyName, dgvAttributesSpreadsheet.Imperial)
+                    numberAtt = New AttData_Ex_Double(Me, DirectCast(dp.Value, Double), dp.PropertyName, dgvAttributesSpreadsheet.Imperial)
                     Dim allowedValues = dp.GetAllowedValues()
-                    If Not allowedValues Is Nothing AndAlso Not allowedValues.Count = 0 Then att2d.AllowedValues.AddRange(dp.GetAllowedValues)
-                    Add(att2d, False)
+                    If Not allowedValues Is Nothing AndAlso Not allowedValues.Count = 0 Then numberAtt.AllowedValues.AddRange(dp.GetAllowedValues)
+                    Add(numberAtt, False)
                 ElseIf dp.UnitsType = DynamicBlockReferencePropertyUnitsType.Angular Then
                     ' Radians are rounded to whole degrees, so π/2 becomes 90. No units are passed
                     ' for angles.
-                    att2d = New AttData_Ex_Double(Me, Math.Round(DirectCast(dp.Value, Double) * 180 / Math.PI), dp.PropertyName)
-                    att2d.IsAngular = True
-                    Add(att2d, False)
+                    numberAtt = New AttData_Ex_Double(Me, Math.Round(DirectCast(dp.Value, Double) * 180 / Math.PI), dp.PropertyName)
+                    numberAtt.IsAngular = True
+                    Add(numberAtt, False)
                 ElseIf dp.UnitsType = DynamicBlockReferencePropertyUnitsType.NoUnits Then
-                    Dim att2s = New AttData_Ex_String(Me, dp.Value.ToString, dp.PropertyName)
+                    Dim textAtt = New AttData_Ex_String(Me, dp.Value.ToString, dp.PropertyName)
                     Dim allowedValues = dp.GetAllowedValues()
-                    If Not allowedValues Is Nothing AndAlso Not allowedValues.Count = 0 Then att2s.AllowedValues.AddRange(dp.GetAllowedValues)
-                    Add(att2s, False)
+                    If Not allowedValues Is Nothing AndAlso Not allowedValues.Count = 0 Then textAtt.AllowedValues.AddRange(dp.GetAllowedValues)
+                    Add(textAtt, False)
 
                 End If
 
@@ -271,15 +271,15 @@ Public Class BrefData
     ''' Dynamic properties get the "~*" prefix and a shared prompt. The same object goes into both
     ''' lists, so an edit shows in each.
     ''' </summary>
-    Private Sub Add(att2d As AttData, Optional insertatfirst As Boolean = False) 'this insert is to set position data at the beginning to show it as first column
+    Private Sub Add(att As AttData, Optional insertatfirst As Boolean = False) 'this insert is to set position data at the beginning to show it as first column
         If Not insertatfirst Then 'if adding elements orig attributes
-            att2d.tag = DynamicPropTag(att2d.tag)
-            att2d.prompt = My.Resources.DynamicPropertyPrompt
-            attDatas.Add(att2d)
-            attDatasSynced.Add(att2d)
+            att.tag = DynamicPropTag(att.tag)
+            att.prompt = My.Resources.DynamicPropertyPrompt
+            attDatas.Add(att)
+            attDatasSynced.Add(att)
         Else
-            attDatas.Insert(0, att2d)
-            attDatasSynced.Insert(0, att2d)
+            attDatas.Insert(0, att)
+            attDatasSynced.Insert(0, att)
         End If
     End Sub
 

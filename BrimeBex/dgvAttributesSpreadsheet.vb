@@ -519,8 +519,7 @@ Public Class dgvAttributesSpreadsheet
         grid.Rows.Clear()
         If grid.Columns.Count = 0 Then
             For Each header As String In {StringTable.CachedText113, StringTable.CachedText114, StringTable.CachedText137, StringTable.CachedText115}
-                Dim col As DataGridViewColumn = AddColumn(header, header)
-                col.ReadOnly = True
+                AddColumn(header, header).ReadOnly = True
             Next
         End If
         If Not keepColumns Then
@@ -582,8 +581,8 @@ Public Class dgvAttributesSpreadsheet
     Public Sub FilterNAColumns()
         For Each col As DataGridViewColumn In DataGridView.Columns
             If col.Index < keyColumns Then Continue For
-            Dim kind As Boolean = If(ColIsPosition(col.Name), EditPositions, If(ColIsDynProp(col.Name), EditDynProps, True))
-            col.Visible = kind AndAlso DataGridView.Rows.Cast(Of DataGridViewRow).Any(Function(r) r IsNot filterrow AndAlso r.Visible AndAlso r.Cells(col.Index).Tag IsNot Nothing)
+            Dim kindShown As Boolean = If(ColIsPosition(col.Name), EditPositions, If(ColIsDynProp(col.Name), EditDynProps, True))
+            col.Visible = kindShown AndAlso DataGridView.Rows.Cast(Of DataGridViewRow).Any(Function(r) r IsNot filterrow AndAlso r.Visible AndAlso r.Cells(col.Index).Tag IsNot Nothing)
         Next
     End Sub
 

@@ -67,8 +67,7 @@ Public Class AttData
     End Sub
 
     Friend Overridable Function CloneWithParent(newparent As BrefData) As AttData
-        Dim att As New AttData(Me, newparent)
-        Return att
+        Return New AttData(Me, newparent)
     End Function
 
     ''' <summary>
@@ -144,10 +143,6 @@ Public Class AttData
     ''' <remarks></remarks>
     Overridable Sub LoadToCell(cell As DataGridViewCell, style_cellhasformatorfield As DataGridViewCellStyle)
 
-        If Not AllowedValues Is Nothing Then
-            Dim af = AllowedValues.Count
-        End If
-
         cell.Value = Value
 
         ' The cell points back to this object, and mCell lets later edits and Apply refresh the
@@ -158,7 +153,7 @@ Public Class AttData
         ' value.
         If Not editedmtextcode Is Nothing Then
             cell.Style = style_cellhasformatorfield
-            cell.ToolTipText = My.Resources.message57
+            cell.ToolTipText = My.Resources.FieldsOrFormatTooltip
         End If
 
     End Sub
@@ -265,7 +260,6 @@ Public Class AttData
         attref.UpgradeOpen()
 
         Dim val = Value
-        Dim textcode = editedmtextcode
 
         ' When a code is pending, the code is written instead of its evaluated text, so the fields
         ' survive.
@@ -276,10 +270,10 @@ Public Class AttData
         ' Only the first of the two markers found is replaced.
         If isMultilines Then
             '' update attribute value from aci file loaded into dgv)
-            If val.Contains(My.Resources.message49) Then
-                val = val.Replace(My.Resources.message49, My.Resources.message48)
-            ElseIf val.Contains(My.Resources.message50) Then
-                val = val.Replace(My.Resources.message50, My.Resources.message48)
+            If val.Contains(vbCrLf) Then
+                val = val.Replace(vbCrLf, My.Resources.ParagraphCode)
+            ElseIf val.Contains(vbLf) Then
+                val = val.Replace(vbLf, My.Resources.ParagraphCode)
             End If
         End If
 
@@ -315,8 +309,8 @@ Public Class AttData
 
     End Property
 
-    Friend Sub New(bddata As BrefData)
-        parent = bddata
+    Friend Sub New(brefD As BrefData)
+        parent = brefD
     End Sub
     Private Sub Updatevalue(attref As AttributeReference, mDwg As AcadDrawing)
 
@@ -428,17 +422,13 @@ Public Class AttData_Ex_Double
     ''' </summary>
     Private Sub UpdateEditedValue()
         Try
-            Dim valfailed As Boolean = False
-            Dim valresult As Double = 0
-
             '               if property has been edited again, then convert it to double if there is to be changed to imperial/metric
             If Not editedvalue Is Nothing Then
 
                 'convert new string format to Double format
                 '' this is not needed, but do it. It sets imperial units.
                 Try
-                    valresult = Commons4.ValX(editedvalue, valfailed)
-                    editedvalue = dgvAttributesSpreadsheet.ValueToString(valresult, Imperial)
+                    editedvalue = dgvAttributesSpreadsheet.ValueToString(Commons4.ValX(editedvalue, False), Imperial)
                 Catch
                 End Try
 
@@ -457,8 +447,7 @@ Public Class AttData_Ex_Double
     End Sub
 
     Friend Overrides Function CloneWithParent(newparent As BrefData) As AttData
-        Dim att As New AttData_Ex_Double(Me, newparent)
-        Return att
+        Return New AttData_Ex_Double(Me, newparent)
     End Function
 
     ''' <summary>
@@ -480,8 +469,7 @@ Public Class AttData_Ex_Double
     ''' The number is parsed back from Value before the edit is cleared.
     ''' </summary>
     Public Overrides Sub ChangeApplied()
-        Dim valresult As Boolean = False
-        mDoubleValue = Commons4.ValX(Value, valresult)
+        mDoubleValue = Commons4.ValX(Value, False)
         mValue = dgvAttributesSpreadsheet.ValueToString(mDoubleValue, Imperial)
         editedvalue = Nothing
     End Sub
@@ -527,13 +515,13 @@ Public Class AttData_Ex_Double
             ' The three position tags move the block. Any other tag is written as a dynamic
             ' property named by the tag without its prefix.
             Select Case att2.tag
-                Case My.Resources.message46
+                Case BrefData.positionXTag
                     bbasept = New Point3d(mDoubleValue, bbasept.Y, bbasept.Z)
                     ApplyTranslation(abref2, bbasept)
-                Case My.Resources.message44
+                Case BrefData.positionYTag
                     bbasept = New Point3d(bbasept.X, mDoubleValue, bbasept.Z)
                     ApplyTranslation(abref2, bbasept)
-                Case My.Resources.message47
+                Case BrefData.positionZTag
                     bbasept = New Point3d(bbasept.X, bbasept.Y, mDoubleValue)
                     ApplyTranslation(abref2, bbasept)
                 Case Else
@@ -567,8 +555,7 @@ Public Class AttData_Ex_String
     End Sub
 
     Friend Overrides Function CloneWithParent(newparent As BrefData) As AttData
-        Dim att As New AttData_Ex_String(Me, newparent)
-        Return att
+        Return New AttData_Ex_String(Me, newparent)
     End Function
 
     Public Sub New(brefD As BrefData, Value As String, ColumnHeaderAsTag As String)
@@ -606,7 +593,6 @@ Public Class AttData_Ex_String
     ''' </summary>
     Public Overrides Sub Apply(att2 As AttData, mDwg As AcadDrawing, unlockL As UnlockLayer, Optional abref2 As AcadBlockReference = Nothing)
         abref2.BlockReference.UpgradeOpen()
-        Dim bbasept As Point3d = abref2.BlockReference.Position
 
         abref2.GetDynProp(BrefData.TagFromDynamicProp(tag), Value)
         ChangeApplied()

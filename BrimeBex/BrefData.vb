@@ -133,11 +133,11 @@ Public Class BrefData
         attDatasSynced = New List(Of AttData)
         ' textstrings and textcodestrings are read at the same index as attdefs. For example, tags
         ' A, B, A give counters 1, 1, 2.
-        Dim ii = 0
+        Dim index = 0
         Dim taglistForPromptCounters As New List(Of String)
         For Each attid In attdefs
-            Dim textstring = textstrings(ii)
-            Dim textcodestring = textcodestrings(ii)
+            Dim textstring = textstrings(index)
+            Dim textcodestring = textcodestrings(index)
             Dim attdef As AttributeDefinition = TryCast(tran.GetObject(attid, OpenMode.ForRead), AttributeDefinition)
             Dim tag = attdef.Tag.ToUpper
             Dim tagCounter = 0
@@ -149,9 +149,9 @@ Public Class BrefData
             Dim attd As New AttData(attdef, Me, tagCounter, textstring, textcodestring)
             attDatas.Add(attd)
             attDatasSynced.Add(attd)
-            ii = ii + 1
+            index = index + 1
         Next
-        Me.Load(leader, tran)
+        Me.LoadLayout(leader, tran)
 
     End Sub
 
@@ -167,26 +167,20 @@ Public Class BrefData
 
         ' Pass 1 reads the attributes as they are. Pass 2 syncs them with the block definition and
         ' reads them again into attDatasSynced.
-        For ii = 1 To 2
+        For pass = 1 To 2
 
             ' Skipping the sync leaves attDatasSynced without attribute entries.
-            If noneedAttSync AndAlso ii = 2 Then Exit For
+            If noneedAttSync AndAlso pass = 2 Then Exit For
 
-            If ii = 2 Then
+            If pass = 2 Then
 
                 ''' sync attributes block to update the graphics, and the reference attributes values
                 AcadAttributeCommons.AttributesSYNC(bdNewDefinition, abref.BlockReference, mTrans, False)
             End If
 
 
-            Dim attrefsCol As AttributeCollection = Nothing
-
-
-            attrefsCol = abref.BlockReference.AttributeCollection
-
-
             Dim taglistForPromptCounters As New List(Of String)
-            For Each attrefId As ObjectId In attrefsCol
+            For Each attrefId As ObjectId In abref.BlockReference.AttributeCollection
                 If attrefId.IsErased Then Continue For
                 Dim attref As AttributeReference = CType(mTrans.GetObject(attrefId, OpenMode.ForRead), AttributeReference)
                 Dim attdef = AcadAttributeCommons.FindAttributeDef(attref, abref.BlockReference, mDwg)
@@ -205,7 +199,7 @@ Public Class BrefData
                     attd = New AttData(attref, Me, tagCounter, attdef.Prompt, mDwg)
                 End If
 
-                If ii = 1 Then
+                If pass = 1 Then
                     attDatas.Add(attd)
                 Else
                     attDatasSynced.Add(attd)
@@ -217,7 +211,7 @@ Public Class BrefData
         layer = abref.BlockReference.Layer
 
 
-        Me.Load(abref.BlockReference, mTrans)
+        Me.LoadLayout(abref.BlockReference, mTrans)
         ' After the sync, an entry that had fields keeps its value and layer from before the sync.
         If attDatas.Count > 0 OrElse attDatasSynced.Count > 0 Then
             For Each adCurr In attDatasSynced
@@ -234,36 +228,36 @@ Public Class BrefData
 
         ' Each entry is inserted at index 0 in the order Z, Y, X, so X, Y and Z end up as the
         ' first columns.
-        Dim att2d As AttData_Ex_Double = New AttData_Ex_Double(Me, Position.Z, My.Resources.message47, dgvAttributesSpreadsheet.Imperial)
-        Add(att2d, True)
-        att2d = New AttData_Ex_Double(Me, Position.Y, My.Resources.message44, dgvAttributesSpreadsheet.Imperial)
-        Add(att2d, True)
-        att2d = New AttData_Ex_Double(Me, Position.X, My.Resources.message46, dgvAttributesSpreadsheet.Imperial)
-        Add(att2d, True)
+        Dim numberAtt As AttData_Ex_Double = New AttData_Ex_Double(Me, Position.Z, positionZTag, dgvAttributesSpreadsheet.Imperial)
+        Add(numberAtt, True)
+        numberAtt = New AttData_Ex_Double(Me, Position.Y, positionYTag, dgvAttributesSpreadsheet.Imperial)
+        Add(numberAtt, True)
+        numberAtt = New AttData_Ex_Double(Me, Position.X, positionXTag, dgvAttributesSpreadsheet.Imperial)
+        Add(numberAtt, True)
 
 
         If abref.BlockReference.IsDynamicBlock Then
             '' save Dynamic  properties
             For Each dp As DynamicBlockReferenceProperty In abref.BlockReference.DynamicBlockReferencePropertyCollection
-                ' The property named by message45 is not listed.
-                If dp.PropertyName = My.Resources.message45 Then Continue For
+                ' The property named by OriginProperty is not listed.
+                If dp.PropertyName = My.Resources.OriginProperty Then Continue For
 
                 If dp.UnitsType = DynamicBlockReferencePropertyUnitsType.Distance Then
-                    att2d = New AttData_Ex_Double(Me, DirectCast(dp.Value, Double), dp.PropertyName, dgvAttributesSpreadsheet.Imperial)
+                    numberAtt = New AttData_Ex_Double(Me, DirectCast(dp.Value, Double), dp.PropertyName, dgvAttributesSpreadsheet.Imperial)
                     Dim allowedValues = dp.GetAllowedValues()
-                    If Not allowedValues Is Nothing AndAlso Not allowedValues.Count = 0 Then att2d.AllowedValues.AddRange(dp.GetAllowedValues)
-                    Add(att2d, False)
+                    If Not allowedValues Is Nothing AndAlso Not allowedValues.Count = 0 Then numberAtt.AllowedValues.AddRange(dp.GetAllowedValues)
+                    Add(numberAtt, False)
                 ElseIf dp.UnitsType = DynamicBlockReferencePropertyUnitsType.Angular Then
                     ' Radians are rounded to whole degrees, so π/2 becomes 90. No units are passed
                     ' for angles.
-                    att2d = New AttData_Ex_Double(Me, Math.Round(DirectCast(dp.Value, Double) * 180 / Math.PI), dp.PropertyName)
-                    att2d.IsAngular = True
-                    Add(att2d, False)
+                    numberAtt = New AttData_Ex_Double(Me, Math.Round(DirectCast(dp.Value, Double) * 180 / Math.PI), dp.PropertyName)
+                    numberAtt.IsAngular = True
+                    Add(numberAtt, False)
                 ElseIf dp.UnitsType = DynamicBlockReferencePropertyUnitsType.NoUnits Then
-                    Dim att2s = New AttData_Ex_String(Me, dp.Value.ToString, dp.PropertyName)
+                    Dim textAtt = New AttData_Ex_String(Me, dp.Value.ToString, dp.PropertyName)
                     Dim allowedValues = dp.GetAllowedValues()
-                    If Not allowedValues Is Nothing AndAlso Not allowedValues.Count = 0 Then att2s.AllowedValues.AddRange(dp.GetAllowedValues)
-                    Add(att2s, False)
+                    If Not allowedValues Is Nothing AndAlso Not allowedValues.Count = 0 Then textAtt.AllowedValues.AddRange(dp.GetAllowedValues)
+                    Add(textAtt, False)
 
                 End If
 
@@ -277,26 +271,26 @@ Public Class BrefData
     ''' Dynamic properties get the "~*" prefix and a shared prompt. The same object goes into both
     ''' lists, so an edit shows in each.
     ''' </summary>
-    Private Sub Add(att2d As AttData, Optional insertatfirst As Boolean = False) 'this insert is to set position data at the beginning to show it as first column
+    Private Sub Add(att As AttData, Optional insertatfirst As Boolean = False) 'this insert is to set position data at the beginning to show it as first column
         If Not insertatfirst Then 'if adding elements orig attributes
-            att2d.tag = DynamicPropTag(att2d.tag)
-            att2d.prompt = My.Resources.message51
-            attDatas.Add(att2d)
-            attDatasSynced.Add(att2d)
+            att.tag = DynamicPropTag(att.tag)
+            att.prompt = My.Resources.DynamicPropertyPrompt
+            attDatas.Add(att)
+            attDatasSynced.Add(att)
         Else
-            attDatas.Insert(0, att2d)
-            attDatasSynced.Insert(0, att2d)
+            attDatas.Insert(0, att)
+            attDatasSynced.Insert(0, att)
         End If
     End Sub
 
-    Private Sub Load(ent As Entity, tran As Autodesk.AutoCAD.DatabaseServices.Transaction)
-        Dim breco As BlockTableRecord = CType(tran.GetObject(ent.BlockId, OpenMode.ForRead), BlockTableRecord)
+    Private Sub LoadLayout(ent As Entity, tran As Autodesk.AutoCAD.DatabaseServices.Transaction)
+        Dim owner As BlockTableRecord = CType(tran.GetObject(ent.BlockId, OpenMode.ForRead), BlockTableRecord)
 
         ' Entities in a layout record its name and tab order. For any other owner, layout holds
         ' the owner's block name and layoutTab stays at -1.
-        If breco.IsLayout Then
-            Dim lay As Layout = CType(tran.GetObject(breco.LayoutId, OpenMode.ForRead), Layout)
-            layout = My.Resources.message43 & lay.LayoutName & "]"
+        If owner.IsLayout Then
+            Dim lay As Layout = CType(tran.GetObject(owner.LayoutId, OpenMode.ForRead), Layout)
+            layout = My.Resources.LayoutPrefix & lay.LayoutName & "]"
             layoutTab = lay.TabOrder
         Else
             layout = ent.BlockName

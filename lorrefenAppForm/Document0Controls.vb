@@ -39,8 +39,8 @@ Public Class TextDocument
             ' A held stream may already have been read or written, so rewind it before reading.
             ' Disposing the reader closes mFilestr.
             mFilestr.Position = 0
-            Using s = New IO.StreamReader(mFilestr)
-                mContent = s.ReadToEnd
+            Using reader = New IO.StreamReader(mFilestr)
+                mContent = reader.ReadToEnd
             End Using
             OpenFile(Nothing)
         Else
@@ -321,9 +321,9 @@ Public MustInherit Class Document0Controls(Of T As Document0)
             ' Without AutoSave, the user is asked only when there are changes. No discards them,
             ' and Cancel, including a cancelled save, aborts the close.
             If doc.Modified Then
-                Dim s = MessageBox.Show("""" & doc.FilePath & """ is modified. Do you want to save the change?", MessageboxTitle, MessageBoxButtons.YesNoCancel)
-                If s = DialogResult.Cancel Then Return s
-                If s = DialogResult.Yes Then
+                Dim answer = MessageBox.Show("""" & doc.FilePath & """ is modified. Do you want to save the change?", MessageboxTitle, MessageBoxButtons.YesNoCancel)
+                If answer = DialogResult.Cancel Then Return answer
+                If answer = DialogResult.Yes Then
                     If Me.ClickSave = DialogResult.Cancel Then Return DialogResult.Cancel
                 End If
             End If

@@ -369,22 +369,21 @@ Public MustInherit Class Document0Controls(Of T As Document0)
         End Get
     End Property
 
-    Private Function setupAndShowFileDialog(dia As FileDialog) As DialogResult
-        Dim ss As String = Nothing
-        ss = Commons1.GetFilter(mDocument0s.Extensions)
+    Private Function setupAndShowFileDialog(dialog As FileDialog) As DialogResult
+        Dim filter = Commons1.GetFilter(mDocument0s.Extensions)
         ' An empty or Nothing filter keeps the dialog's own filter.
-        If ss <> "" Then dia.Filter = ss
+        If filter <> "" Then dialog.Filter = filter
 
         Try
             ' Any failure assigning the stored folder is ignored so the dialog still opens.
-            dia.InitialDirectory = PreviousBrowsingFolderPath
+            dialog.InitialDirectory = PreviousBrowsingFolderPath
         Catch
         End Try
-        dia.RestoreDirectory = False
-        Dim Result As DialogResult = dia.ShowDialog
+        dialog.RestoreDirectory = False
+        Dim Result As DialogResult = dialog.ShowDialog
         If Result = DialogResult.OK Then
             ' The folder is remembered only when the user confirms.
-            PreviousBrowsingFolderPath = IO.Path.GetDirectoryName(dia.FileName)
+            PreviousBrowsingFolderPath = IO.Path.GetDirectoryName(dialog.FileName)
         End If
         Return Result
     End Function
@@ -397,9 +396,9 @@ Public MustInherit Class Document0Controls(Of T As Document0)
             If AskSaveBeforeClose(mDocument0s.ActiveDocument) = DialogResult.Cancel Then Exit Sub
         End If
         Dim filename As String = Nothing
-        Dim dia As New OpenFileDialog
-        If setupAndShowFileDialog(dia) = Windows.Forms.DialogResult.OK Then
-            filename = dia.FileName
+        Dim dialog As New OpenFileDialog
+        If setupAndShowFileDialog(dialog) = Windows.Forms.DialogResult.OK Then
+            filename = dialog.FileName
             Try
                 ' If Open fails, the active document stays unchanged.
                 mDocument0s.ActiveDocument = mDocument0s.Open(filename)
@@ -441,9 +440,9 @@ Public MustInherit Class Document0Controls(Of T As Document0)
         ClickSaveAs = DialogResult.Cancel
         If mDocument0s.ActiveDocument IsNot Nothing Then
             Dim filename As String = Nothing
-            Dim dia As New SaveFileDialog
-            If setupAndShowFileDialog(dia) = Windows.Forms.DialogResult.OK Then
-                filename = dia.FileName
+            Dim dialog As New SaveFileDialog
+            If setupAndShowFileDialog(dialog) = Windows.Forms.DialogResult.OK Then
+                filename = dialog.FileName
                 PreviousBrowsingFolderPath = IO.Path.GetDirectoryName(filename)
                 Try
                     LoadEditorToDocument()

@@ -488,18 +488,18 @@ Public Class Commons1
     ''' Nothing gives Nothing, and an array of only empty entries gives "".
     ''' </summary>
     Public Shared Function GetFilter(Extentions As String()) As String
-        Dim ss As String = Nothing
+        Dim filter As String = Nothing
         If Extentions IsNot Nothing Then
-            ss = ""
+            filter = ""
             For Each ext In Extentions
-                If ext <> "" Then ss &= "*." & ext & ";"
+                If ext <> "" Then filter &= "*." & ext & ";"
             Next
-            If ss <> "" AndAlso ss.EndsWith(";") Then
-                ss = ss.Substring(0, ss.Length - 1)
-                ss = "Files|" & ss
+            If filter <> "" AndAlso filter.EndsWith(";") Then
+                filter = filter.Substring(0, filter.Length - 1)
+                filter = "Files|" & filter
             End If
         End If
-        Return ss
+        Return filter
     End Function
 
     Public Shared Function GetFilter(Extensions As String) As String

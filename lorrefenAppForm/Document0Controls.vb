@@ -411,7 +411,6 @@ Public MustInherit Class Document0Controls(Of T As Document0)
     ''' <summary>Return Ok if saving sucessful. Return Cancel if users click Cancel in the dialog</summary>
     Public Overridable Function ClickSave() As DialogResult
         If disposedValue Then Throw New Exception("The Documents0Controls is disposed")
-        ClickSave = DialogResult.Cancel
         If mDocument0s.ActiveDocument IsNot Nothing Then
             If mDocument0s.ActiveDocument.IsNamed Then
                 Try

@@ -39,8 +39,8 @@ Public Class TextDocument
             ' A held stream may already have been read or written, so rewind it before reading.
             ' Disposing the reader closes mFilestr.
             mFilestr.Position = 0
-            Using s = New IO.StreamReader(mFilestr)
-                mContent = s.ReadToEnd
+            Using reader = New IO.StreamReader(mFilestr)
+                mContent = reader.ReadToEnd
             End Using
             OpenFile(Nothing)
         Else
@@ -321,9 +321,9 @@ Public MustInherit Class Document0Controls(Of T As Document0)
             ' Without AutoSave, the user is asked only when there are changes. No discards them,
             ' and Cancel, including a cancelled save, aborts the close.
             If doc.Modified Then
-                Dim s = MessageBox.Show("""" & doc.FilePath & """ is modified. Do you want to save the change?", MessageboxTitle, MessageBoxButtons.YesNoCancel)
-                If s = DialogResult.Cancel Then Return s
-                If s = DialogResult.Yes Then
+                Dim answer = MessageBox.Show("""" & doc.FilePath & """ is modified. Do you want to save the change?", MessageboxTitle, MessageBoxButtons.YesNoCancel)
+                If answer = DialogResult.Cancel Then Return answer
+                If answer = DialogResult.Yes Then
                     If Me.ClickSave = DialogResult.Cancel Then Return DialogResult.Cancel
                 End If
             End If
@@ -369,22 +369,21 @@ Public MustInherit Class Document0Controls(Of T As Document0)
         End Get
     End Property
 
-    Private Function setupAndShowFileDialog(dia As FileDialog) As DialogResult
-        Dim ss As String = Nothing
-        ss = Commons1.GetFilter(mDocument0s.Extensions)
+    Private Function setupAndShowFileDialog(dialog As FileDialog) As DialogResult
+        Dim filter = Commons1.GetFilter(mDocument0s.Extensions)
         ' An empty or Nothing filter keeps the dialog's own filter.
-        If ss <> "" Then dia.Filter = ss
+        If filter <> "" Then dialog.Filter = filter
 
         Try
             ' Any failure assigning the stored folder is ignored so the dialog still opens.
-            dia.InitialDirectory = PreviousBrowsingFolderPath
+            dialog.InitialDirectory = PreviousBrowsingFolderPath
         Catch
         End Try
-        dia.RestoreDirectory = False
-        Dim Result As DialogResult = dia.ShowDialog
+        dialog.RestoreDirectory = False
+        Dim Result As DialogResult = dialog.ShowDialog
         If Result = DialogResult.OK Then
             ' The folder is remembered only when the user confirms.
-            PreviousBrowsingFolderPath = IO.Path.GetDirectoryName(dia.FileName)
+            PreviousBrowsingFolderPath = IO.Path.GetDirectoryName(dialog.FileName)
         End If
         Return Result
     End Function
@@ -397,9 +396,9 @@ Public MustInherit Class Document0Controls(Of T As Document0)
             If AskSaveBeforeClose(mDocument0s.ActiveDocument) = DialogResult.Cancel Then Exit Sub
         End If
         Dim filename As String = Nothing
-        Dim dia As New OpenFileDialog
-        If setupAndShowFileDialog(dia) = Windows.Forms.DialogResult.OK Then
-            filename = dia.FileName
+        Dim dialog As New OpenFileDialog
+        If setupAndShowFileDialog(dialog) = Windows.Forms.DialogResult.OK Then
+            filename = dialog.FileName
             Try
                 ' If Open fails, the active document stays unchanged.
                 mDocument0s.ActiveDocument = mDocument0s.Open(filename)
@@ -412,7 +411,6 @@ Public MustInherit Class Document0Controls(Of T As Document0)
     ''' <summary>Return Ok if saving sucessful. Return Cancel if users click Cancel in the dialog</summary>
     Public Overridable Function ClickSave() As DialogResult
         If disposedValue Then Throw New Exception("The Documents0Controls is disposed")
-        ClickSave = DialogResult.Cancel
         If mDocument0s.ActiveDocument IsNot Nothing Then
             If mDocument0s.ActiveDocument.IsNamed Then
                 Try
@@ -441,9 +439,9 @@ Public MustInherit Class Document0Controls(Of T As Document0)
         ClickSaveAs = DialogResult.Cancel
         If mDocument0s.ActiveDocument IsNot Nothing Then
             Dim filename As String = Nothing
-            Dim dia As New SaveFileDialog
-            If setupAndShowFileDialog(dia) = Windows.Forms.DialogResult.OK Then
-                filename = dia.FileName
+            Dim dialog As New SaveFileDialog
+            If setupAndShowFileDialog(dialog) = Windows.Forms.DialogResult.OK Then
+                filename = dialog.FileName
                 PreviousBrowsingFolderPath = IO.Path.GetDirectoryName(filename)
                 Try
                     LoadEditorToDocument()
@@ -489,18 +487,18 @@ Public Class Commons1
     ''' Nothing gives Nothing, and an array of only empty entries gives "".
     ''' </summary>
     Public Shared Function GetFilter(Extentions As String()) As String
-        Dim ss As String = Nothing
+        Dim filter As String = Nothing
         If Extentions IsNot Nothing Then
-            ss = ""
+            filter = ""
             For Each ext In Extentions
-                If ext <> "" Then ss &= "*." & ext & ";"
+                If ext <> "" Then filter &= "*." & ext & ";"
             Next
-            If ss <> "" AndAlso ss.EndsWith(";") Then
-                ss = ss.Substring(0, ss.Length - 1)
-                ss = "Files|" & ss
+            If filter <> "" AndAlso filter.EndsWith(";") Then
+                filter = filter.Substring(0, filter.Length - 1)
+                filter = "Files|" & filter
             End If
         End If
-        Return ss
+        Return filter
     End Function
 
     Public Shared Function GetFilter(Extensions As String) As String

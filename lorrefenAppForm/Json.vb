@@ -16,11 +16,11 @@ Public Class Json
         Return JsonConvert.DeserializeObject(JsonString, t)
     End Function
 
-    Public Shared Sub JasonSerialize_ToFile(obj As Object, t As Type, filepath As String, Indented As Boolean)
-        IO.File.WriteAllText(filepath, JasonSerialize_ToString(obj, t, Indented))
+    Public Shared Sub JsonSerialize_ToFile(obj As Object, t As Type, filepath As String, Indented As Boolean)
+        IO.File.WriteAllText(filepath, JsonSerialize_ToString(obj, t, Indented))
     End Sub
 
-    Public Shared Function JasonSerialize_ToString(obj As Object, t As Type, Optional Indented As Boolean = False) As String
+    Public Shared Function JsonSerialize_ToString(obj As Object, t As Type, Optional Indented As Boolean = False) As String
         Return JsonConvert.SerializeObject(obj, t, If(Indented, Formatting.Indented, Formatting.None), Nothing)
     End Function
 End Class

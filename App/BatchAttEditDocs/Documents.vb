@@ -21,13 +21,13 @@ Friend Class BatchAttEditDocument
     End Function
 
     Protected Overrides Function Write(newfilelocation As String) As Boolean
-        _lorrefenAppForm.Json.JasonSerialize_ToFile(Data, GetType(DocBAE_Data), newfilelocation, False)
+        _lorrefenAppForm.Json.JsonSerialize_ToFile(Data, GetType(DocBAE_Data), newfilelocation, False)
         Return True
     End Function
 
     Public Overrides Function ToString() As String
         ' Returns Data as JSON text, the same form SetDataFromJson accepts.
-        Return _lorrefenAppForm.Json.JasonSerialize_ToString(Data, GetType(DocBAE_Data))
+        Return _lorrefenAppForm.Json.JsonSerialize_ToString(Data, GetType(DocBAE_Data))
     End Function
 
     ''' <summary>

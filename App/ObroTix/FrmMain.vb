@@ -403,9 +403,8 @@ Public Class FrmMain
     End Sub
 
     ''' <summary>
-    ''' This does not pump messages. True hides the bottom buttons and suspends
-    ''' layout for a long operation; False restores them and recomputes Apply and the
-    ''' filter-dependent states. Calls must be paired.
+    ''' True hides the bottom buttons and suspends layout for a long operation; False restores
+    ''' them and recomputes Apply and the filter-dependent states. Calls must be paired.
     ''' </summary>
     Private Sub SetBusy(ByVal busy As Boolean)
 

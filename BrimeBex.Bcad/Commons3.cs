@@ -161,7 +161,6 @@ namespace BrimeBex
                 catch (Exception ex)
                 {
                     VB.ProjectData.SetProjectError(ex);
-                    Exception ex2 = ex;
                     VB.ProjectData.ClearProjectError();
                 }
             }
@@ -626,7 +625,6 @@ namespace BrimeBex
             catch (Exception ex)
             {
                 VB.ProjectData.SetProjectError(ex);
-                Exception ex2 = ex;
                 VB.ProjectData.ClearProjectError();
             }
             return viewports;
@@ -661,14 +659,12 @@ namespace BrimeBex
                 catch (Exception ex)
                 {
                     VB.ProjectData.SetProjectError(ex);
-                    Exception ex2 = ex;
                     VB.ProjectData.ClearProjectError();
                 }
             }
             catch (Exception ex3)
             {
                 VB.ProjectData.SetProjectError(ex3);
-                Exception ex4 = ex3;
                 VB.ProjectData.ClearProjectError();
             }
             viewport = null;
@@ -789,7 +785,6 @@ namespace BrimeBex
                 catch (Exception ex)
                 {
                     VB.ProjectData.SetProjectError(ex);
-                    var ex2 = ex;
                     VB.ProjectData.ClearProjectError();
                 }
                 // The transaction commits even when rebuilding failed, in which case the summary

@@ -928,7 +928,7 @@ Public Class FrmMain
     Private Sub importWorksheet2Spreadsheet(ws As ExcelWorksheet)
         Dim fnames As List(Of String) = New List(Of String)
         Dim alldata As List(Of List(Of String)) = New List(Of List(Of String))
-        Dim hds As List(Of String) = New List(Of String)
+        Dim headers As List(Of String) = New List(Of String)
 
         Dim sc As Integer = getColIndex(ws, StringTable.CachedText113)
         Dim spc As Integer = getColIndex(ws, StringTable.CachedText114)
@@ -967,9 +967,9 @@ Public Class FrmMain
                 Exit Do
             End If
 
-            Dim s As String = rg.Value.ToString
+            Dim drawingName As String = rg.Value.ToString
             ' fnames keeps each drawing once, in first-seen order.
-            If Not fnames.Contains(s) Then
+            If Not fnames.Contains(drawingName) Then
                 fnames.Add(rg.Value.ToString)
             End If
 
@@ -984,7 +984,7 @@ Public Class FrmMain
 
                 ' Headers are collected only on the pass for the first data row.
                 If alldata.Count = 0 Then
-                    hds.Add(rg.Value.ToString)
+                    headers.Add(rg.Value.ToString)
                 End If
 
                 rg = ws.Cells(iRow, iCol)
@@ -1022,7 +1022,7 @@ Public Class FrmMain
 
         suppressLoad = False
 
-        dgvAttSheet.ImportData(fnames, alldata, hds)
+        dgvAttSheet.ImportData(fnames, alldata, headers)
 
     End Sub
 

@@ -970,7 +970,7 @@ Public Class FrmMain
             Dim drawingName As String = rg.Value.ToString
             ' fnames keeps each drawing once, in first-seen order.
             If Not fnames.Contains(drawingName) Then
-                fnames.Add(rg.Value.ToString)
+                fnames.Add(drawingName)
             End If
 
             Dim sdata As List(Of String) = New List(Of String)
